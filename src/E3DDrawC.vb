@@ -1,0 +1,2 @@
+Public Class E3DDrawC
+End Class

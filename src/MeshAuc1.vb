@@ -1,0 +1,2 @@
+Public Class MeshAuc1
+End Class

@@ -1,0 +1,2 @@
+Public Class MeshAuc6
+End Class

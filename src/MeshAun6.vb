@@ -1,0 +1,2 @@
+Public Class MeshAun6
+End Class

@@ -1,0 +1,2 @@
+Public Class MeshAuz1
+End Class

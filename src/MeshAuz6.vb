@@ -1,0 +1,2 @@
+Public Class MeshAuz6
+End Class

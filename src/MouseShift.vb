@@ -1,0 +1,2 @@
+Public Class MouseShift
+End Class

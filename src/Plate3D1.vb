@@ -1,0 +1,2 @@
+Public Class Plate3D1
+End Class

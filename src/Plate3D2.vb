@@ -1,0 +1,2 @@
+Public Class Plate3D2
+End Class

@@ -1,0 +1,2 @@
+Public Class SolDAdd
+End Class

@@ -1,0 +1,2 @@
+Public Class SolDDat1
+End Class

@@ -1,0 +1,2 @@
+Public Class SolDDat10
+End Class

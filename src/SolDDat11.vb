@@ -1,0 +1,2 @@
+Public Class SolDDat11
+End Class

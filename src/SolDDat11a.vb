@@ -1,0 +1,2 @@
+Public Class SolDDat11a
+End Class

@@ -1,0 +1,2 @@
+Public Class SolDDat11g
+End Class

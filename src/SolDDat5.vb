@@ -1,0 +1,2 @@
+Public Class SolDDat5
+End Class

@@ -1,0 +1,2 @@
+Public Class SolDDat8
+End Class

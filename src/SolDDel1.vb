@@ -1,0 +1,2 @@
+Public Class SolDDel1
+End Class
