@@ -5,7 +5,7 @@ Imports System.Reflection
 ''' Answers the program's message boxes and file dialogs as a person at the screen would, from a
 ''' WinForms timer that ticks inside their modal loops (Mono shows a MsgBox as a MessageBoxForm).
 ''' Answers are taken in order: a DialogResult for a Yes/No box, a path for a file dialog. An OK box
-''' is closed with OK, and a box raised by a file dialog itself (overwrite, create) with Yes.
+''' is closed with OK, and a box raised by a file dialog itself (overwrite, create) with OK or Yes.
 ''' </summary>
 Friend Class UiDriver
     Implements IDisposable
@@ -32,7 +32,8 @@ Friend Class UiDriver
                 If Not yesNo Then
                     f.DialogResult = DialogResult.OK
                 ElseIf fileDialog IsNot Nothing Then
-                    f.DialogResult = DialogResult.Yes
+                    Dim ok = f.Controls.OfType(Of Button)().First(Function(b) {"OK", "Yes"}.Contains(b.Text.Replace("&", "")))
+                    ok.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))
                 Else
                     f.DialogResult = CType(Answers.Dequeue(), DialogResult)
                 End If
@@ -46,7 +47,9 @@ Friend Class UiDriver
                 buttons.First(Function(b) b.Text.Replace("&", "") = "Cancel").PerformClick()
             Else
                 AllControls(fileDialog).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = CStr(answer)
-                buttons.First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save").PerformClick()
+                Dim ok = buttons.First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save")
+                ' Clicked after this tick, since a box that the click raises must find the timer free.
+                ok.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))
             End If
         End If
     End Sub
