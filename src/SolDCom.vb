@@ -357,7 +357,7 @@ Module SolDCom
             buf1 = "[半断面のデータファイル名]"
             buf3 = "半断面内の基準位置ＸB、ＹB"
         End If
-        crbuf = buf1 & ", " & Faum
+        crbuf = buf1 & "," & Faum
         Afile.WriteLine(crbuf)
         If KindSect > 1 Then
             crbuf = buf2 & "," & Fadd
