@@ -69,13 +69,13 @@ Public Class MeshAuz5M
         ' CircleData.
         Npadd = Npadd + 1
         dx1 = 0.5 * (th1 + th2)
-        XLadd(Npadd) = rc * Math.Cos(dx1)
-        YLadd(Npadd) = rc * Math.Sin(dx1)
+        XLadd(Npadd) = xc + rc * Math.Cos(dx1)
+        YLadd(Npadd) = yc + rc * Math.Sin(dx1)
 
         Npadd = Npadd + 1
         dx1 = 0.5 * (th3 + th2)
-        XLadd(Npadd) = rc * Math.Cos(dx1)
-        YLadd(Npadd) = rc * Math.Sin(dx1)
+        XLadd(Npadd) = xc + rc * Math.Cos(dx1)
+        YLadd(Npadd) = yc + rc * Math.Sin(dx1)
 
         Exit Sub
 
@@ -101,7 +101,7 @@ Public Class MeshAuz5M
     Private Sub CircleData(ByVal x1 As Single, ByVal y1 As Single,
         ByVal x2 As Single, ByVal y2 As Single, ByVal x3 As Single,
         ByRef y3 As Single, ByRef xc As Single, ByRef yc As Single,
-        ByVal rc As Single, ByRef th1 As Single, ByRef th2 As Single,
+        ByRef rc As Single, ByRef th1 As Single, ByRef th2 As Single,
         ByRef th3 As Single)
         '-------------------------------------------------------------
         '     3点座標による円データ計算
@@ -151,9 +151,9 @@ Public Class MeshAuz5M
 
         '連立式計算
         cn = x1b * y2b - x2b * y1b
-        cm = cc * y2b - x2b * ch
+        cm = cc * y2b - y1b * ch
         xc = cm / cn
-        cm = x1b * ch - cc * y1b
+        cm = x1b * ch - x2b * cc
         yc = cm / cn
 
         x1b = x1 - xc
