@@ -513,7 +513,7 @@ Public Class MeshAuzN
             Dim msg As String = "構造データファイルへ出力しますか？"
             Me.BringToFront()
             If MsgBox(msg, vbYesNo, "計算終了確認") = vbYes Then
-                If Not Fauz = "" Then
+                If Not Faun = "" Then
                     FileName(Faun, fbase) : Fm = fbase & ".au3"
                 End If
                 InOut = 1

@@ -1455,7 +1455,6 @@ Public Class SecNDraw
         ' This prints the unzoomed bitmap. With the default page unit of hundredths of an inch,
         ' 600x450 is 6 by 4.5 inches.
         gr.DrawImage(PictureBox1.Image, 20, 80, 600, 450)
-        gr.Dispose()
     End Sub
     Private Sub SecN3Draw_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
         ' Only one modifier is recorded, with Shift before Ctrl before Alt.
