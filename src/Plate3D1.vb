@@ -38,7 +38,7 @@ Public Class Plate3D1
         Next
     End Sub
     ''' <summary>Number of the node at v, added when no node lies there yet.</summary>
-    Private Shared Function NodeAt(ByVal v() As Single) As Integer
+    Friend Shared Function NodeAt(ByVal v() As Single) As Integer
         For i = 1 To Npoint
             If Math.Abs(X(i) - v(1)) + Math.Abs(Y(i) - v(2)) + Math.Abs(Z(i) - v(3)) < 0.000001 * (1 + Math.Abs(v(1)) + Math.Abs(v(2)) + Math.Abs(v(3))) Then Return i
         Next

@@ -380,9 +380,32 @@ Public Class SolDDat11b
             na = 0
         End If
         Call SolDCom.ReNumberEP(0, na, Mesh(2), Mesh(3))
+        SweepSet(Mesh(1), Rlen(1))
+    End Sub
+    ''' <summary>
+    ''' Builds the sector section of the sweep from rim points given in order round the centre node
+    ''' 1 at (0, 0): angle alphaV (360 closes it), m2 strips and m3 rings.
+    ''' </summary>
+    Friend Sub RimSection(ByVal alphaV As Single, ByVal m2 As Integer, ByVal m3 As Integer, ByVal rimX() As Single, ByVal rimY() As Single)
+        Alpha = alphaV
+        Mesh(2) = m2
+        Mesh(3) = m3
+        DataSizeS()
+        XL2 = rimX
+        YL2 = rimY
+        SolDCom.Nelem = 0
+        SolDCom.Npoint = 0
+        Call PlaneSect()
+        Call ElemGeneS()
+        Call SolDCom.ReNumberEP(0, If(Alpha = 360.0#, 1, 0), m2, m3)
+    End Sub
+    ''' <summary>
+    ''' Sets the sweep of the section along the global X axis, from 0 to length in m1 elements.
+    ''' </summary>
+    Friend Sub SweepSet(ByVal m1 As Integer, ByVal length As Single)
         SolDCom.KindSect = 0
         SolDCom.KindConnect = 0
-        SolDCom.Nsect = Mesh(1)
+        SolDCom.Nsect = m1
         ' Every axial element has a middle plane, hence twice as many planes as sections.
         Ns2 = 2 * SolDCom.Nsect
         ReDim SolDCom.Xsect(Ns2)
@@ -398,7 +421,7 @@ Public Class SolDDat11b
         SolDCom.Xsect(0) = 0.0#
         SolDCom.Ysect(0) = 0.0#
         SolDCom.Zsect(0) = 0.0#
-        SolDCom.Xsect(Ns2) = Rlen(1)
+        SolDCom.Xsect(Ns2) = length
         SolDCom.Ysect(Ns2) = 0.0#
         SolDCom.Zsect(Ns2) = 0.0#
     End Sub
@@ -701,38 +724,51 @@ Public Class SolDDat11b
         If (kh >= 0) Then
             Call DataSizeS()
             Call MeshGeneS()
-            Call LeftPlaneData1()
-            SolDCom.Nelem = Nelemb * SolDCom.Nsect
-            Call NodeCount1()
-            ' Example: Npointb=10, Npv=6, Nsect=3 give 10*4+6*3=58 nodes.
-            SolDCom.Npoint = Npointb * (SolDCom.Nsect + 1) + Npv * SolDCom.Nsect
-            ReDim SolDCom.NNelem(SolDCom.Nelem, 20)
-            ReDim SolDCom.NumMat(SolDCom.Nelem)
-            ReDim SolDCom.Xdata(SolDCom.Npoint)
-            ReDim SolDCom.Ydata(SolDCom.Npoint)
-            ReDim SolDCom.Zdata(SolDCom.Npoint)
-            Call LeftPlaneCalc1()
-            Call MeshPlaneCalc()
-            Call ElemGene()
+            SweepSection()
             ' Str puts a leading space on positive numbers, and LTrim removes it.
             SolDCom.Title = "円柱（半径" + LTrim(Str(Rlen(2))) + "×長さ" + LTrim(Str(Rlen(1))) + "）"
-            'データファイルへデータを書き込む
-            Call SolDCom.DfilePrepA()
-            Dim nk As Integer
-            ' All elements get material 1.
-            ReDim SolDCom.NumMat(SolDCom.Nelem)
-            For nk = 1 To SolDCom.Nelem
-                SolDCom.NumMat(nk) = 1
-            Next
-            '
-            '  データファイルへの書き込み
-            '
-            If MsgBox("新しい構造データをファイルへ出力しますか？", MsgBoxStyle.YesNo, "計算終了確認") = MsgBoxResult.Yes Then
-                SolDCom.InOut = 1
-                Dim newDat As New SolDDat6
-                newDat.Show()
-            End If
+            SweepEnd()
             Me.Close()
+        End If
+    End Sub
+    ''' <summary>
+    ''' Sweeps the section in X, Y and NNelem(,8) through the stations SweepSet made, into the
+    ''' 20-node model.
+    ''' </summary>
+    Friend Sub SweepSection()
+        Call LeftPlaneData1()
+        SolDCom.Nelem = Nelemb * SolDCom.Nsect
+        Call NodeCount1()
+        ' Example: Npointb=10, Npv=6, Nsect=3 give 10*4+6*3=58 nodes.
+        SolDCom.Npoint = Npointb * (SolDCom.Nsect + 1) + Npv * SolDCom.Nsect
+        ReDim SolDCom.NNelem(SolDCom.Nelem, 20)
+        ReDim SolDCom.NumMat(SolDCom.Nelem)
+        ReDim SolDCom.Xdata(SolDCom.Npoint)
+        ReDim SolDCom.Ydata(SolDCom.Npoint)
+        ReDim SolDCom.Zdata(SolDCom.Npoint)
+        Call LeftPlaneCalc1()
+        Call MeshPlaneCalc()
+        Call ElemGene()
+    End Sub
+    ''' <summary>
+    ''' Prepares the model for the file, gives every element material 1 and offers the save.
+    ''' </summary>
+    Friend Shared Sub SweepEnd()
+        'データファイルへデータを書き込む
+        Call SolDCom.DfilePrepA()
+        Dim nk As Integer
+        ' All elements get material 1.
+        ReDim SolDCom.NumMat(SolDCom.Nelem)
+        For nk = 1 To SolDCom.Nelem
+            SolDCom.NumMat(nk) = 1
+        Next
+        '
+        '  データファイルへの書き込み
+        '
+        If MsgBox("新しい構造データをファイルへ出力しますか？", MsgBoxStyle.YesNo, "計算終了確認") = MsgBoxResult.Yes Then
+            SolDCom.InOut = 1
+            Dim newDat As New SolDDat6
+            newDat.Show()
         End If
     End Sub
 

@@ -465,8 +465,10 @@ Public Class SolDDat11f
       SolDCom.Nelem = Nelemb * SolDCom.Nsect
       Call NodeCount1()
       ' There are Nsect+1 full faces of Npointb nodes and Nsect midside layers of only the Npv
-      ' corner nodes. With Npointb=29, Npv=13 and Nsect=4 this gives 29*5+13*4 = 197.
+      ' corner nodes. With Npointb=29, Npv=13 and Nsect=4 this gives 29*5+13*4 = 197. A closed
+      ' ring ends on face 0, so it has one full face fewer.
       SolDCom.Npoint = Npointb * (SolDCom.Nsect + 1) + Npv * SolDCom.Nsect
+      If Alpha = 360 Then SolDCom.Npoint = SolDCom.Npoint - Npointb
       ReDim SolDCom.NNelem(SolDCom.Nelem, 20), SolDCom.NumMat(SolDCom.Nelem)
       ReDim SolDCom.Xdata(SolDCom.Npoint), SolDCom.Ydata(SolDCom.Npoint), SolDCom.Zdata(SolDCom.Npoint)
       Call LeftPlaneCalc2()
