@@ -461,37 +461,41 @@ Public Class SolDDat11f
 
       Call DataSizeS()
       Call MeshGeneS()
-      Call LeftPlaneData1()
-      SolDCom.Nelem = Nelemb * SolDCom.Nsect
-      Call NodeCount1()
-      ' There are Nsect+1 full faces of Npointb nodes and Nsect midside layers of only the Npv
-      ' corner nodes. With Npointb=29, Npv=13 and Nsect=4 this gives 29*5+13*4 = 197. A closed
-      ' ring ends on face 0, so it has one full face fewer.
-      SolDCom.Npoint = Npointb * (SolDCom.Nsect + 1) + Npv * SolDCom.Nsect
-      If Alpha = 360 Then SolDCom.Npoint = SolDCom.Npoint - Npointb
-      ReDim SolDCom.NNelem(SolDCom.Nelem, 20), SolDCom.NumMat(SolDCom.Nelem)
-      ReDim SolDCom.Xdata(SolDCom.Npoint), SolDCom.Ydata(SolDCom.Npoint), SolDCom.Zdata(SolDCom.Npoint)
-      Call LeftPlaneCalc2()
-      ' MeshPlaneCalR and ElemGeneR both read KindRad to close a 360° ring, so it must be set
-      ' first.
-      If Alpha = 360 Then KindRad = 0 Else KindRad = 1
-      Call MeshPlaneCalR()
-      Call ElemGeneR()
+      Revolve()
       SolDCom.Title = "円断面のリング（リング半径" + LTrim(Str(Rlen(1))) + _
                                               "×角度（°）" + LTrim(Str(Alpha)) + _
                                               "×円半径" + LTrim(Str(Rlen(2))) + "）"
-      SolDCom.DfilePrepA()           'Save File Data 
-      ReDim SolDCom.NumMat(SolDCom.Nelem)
-      For j = 1 To SolDCom.Nelem
-        SolDCom.NumMat(j) = 1
-      Next
-      If MsgBox("新しい構造データをファイルへ出力しますか？", MsgBoxStyle.YesNo, "計算終了確認") = MsgBoxResult.Yes Then
-        SolDCom.InOut = 1
-        Dim newfrm As New SolDDat6()
-        newfrm.Show()
-      End If
+      SolDDat11b.SweepEnd()
       Close()
     End If
+  End Sub
+  ''' <summary>
+  ''' Revolves the section in X, Y and NNelem(,8), moved out by ringR, about the Z axis over alpha
+  ''' degrees in m1 elements, into the 20-node model.
+  ''' </summary>
+  Friend Sub RevolveSection(ByVal ringR As Single, ByVal alphaV As Single, ByVal m1 As Integer)
+    Rlen(1) = ringR
+    Alpha = alphaV
+    SolDCom.Nsect = m1
+    Revolve()
+  End Sub
+  Private Sub Revolve()
+    Call LeftPlaneData1()
+    SolDCom.Nelem = Nelemb * SolDCom.Nsect
+    Call NodeCount1()
+    ' There are Nsect+1 full faces of Npointb nodes and Nsect midside layers of only the Npv
+    ' corner nodes. With Npointb=29, Npv=13 and Nsect=4 this gives 29*5+13*4 = 197. A closed
+    ' ring ends on face 0, so it has one full face fewer.
+    SolDCom.Npoint = Npointb * (SolDCom.Nsect + 1) + Npv * SolDCom.Nsect
+    If Alpha = 360 Then SolDCom.Npoint = SolDCom.Npoint - Npointb
+    ReDim SolDCom.NNelem(SolDCom.Nelem, 20), SolDCom.NumMat(SolDCom.Nelem)
+    ReDim SolDCom.Xdata(SolDCom.Npoint), SolDCom.Ydata(SolDCom.Npoint), SolDCom.Zdata(SolDCom.Npoint)
+    Call LeftPlaneCalc2()
+    ' MeshPlaneCalR and ElemGeneR both read KindRad to close a 360° ring, so it must be set
+    ' first.
+    If Alpha = 360 Then KindRad = 0 Else KindRad = 1
+    Call MeshPlaneCalR()
+    Call ElemGeneR()
   End Sub
   Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
     Close()

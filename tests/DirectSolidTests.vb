@@ -78,3 +78,27 @@ Public Class DirectSolidTests
         Assert.Equal({"データエラー|寸法が間違っています！"}, Generate(Of SolDDat11e)(Function(m) m.MenuTriCol, "40", "-20", "15", "2", "4", "2"))
     End Sub
 End Class
+
+''' <summary>立体直接生成 › 円筒断面のリング (SolDDat11g).</summary>
+Public Class TubeRingTests
+    Private Shared Function Ring(alpha As String, m1 As String) As List(Of String)
+        Return DirectSolidTests.Generate(Of SolDDat11g)(Function(m) m.MenuCyl2Ring, "50", alpha, "10", "6", m1, "8", "2")
+    End Function
+
+    <Fact>
+    Public Sub RingSectorAndClosedRing()
+        Dim exact = 2 * Math.PI * 50 * Math.PI * (100 - 36)
+        Assert.Equal({"計算終了確認|新しい構造データをファイルへ出力しますか？", "データＯＫ|データのエラーチェックが終了しました！"}, Ring("90", "3"))
+        Assert.Equal(48, Nelem)
+        Assert.InRange(DirectSolidTests.Volume(), exact / 4 * 0.98, exact / 4 * 1.02)
+        Assert.StartsWith("円筒断面のリング", Title)
+        Assert.Equal({"計算終了確認|新しい構造データをファイルへ出力しますか？", "データＯＫ|データのエラーチェックが終了しました！"}, Ring("360", "8"))
+        Assert.Equal(128, Nelem)
+        Assert.InRange(DirectSolidTests.Volume(), exact * 0.98, exact * 1.02)
+    End Sub
+
+    <Fact>
+    Public Sub RingRefusesAnInnerRadiusOutsideTheSection()
+        Assert.Equal({"データエラー|寸法が間違っています！"}, DirectSolidTests.Generate(Of SolDDat11g)(Function(m) m.MenuCyl2Ring, "50", "90", "10", "12", "3", "8", "2"))
+    End Sub
+End Class
