@@ -102,3 +102,39 @@ Public Class TubeRingTests
         Assert.Equal({"データエラー|寸法が間違っています！"}, DirectSolidTests.Generate(Of SolDDat11g)(Function(m) m.MenuCyl2Ring, "50", "90", "10", "12", "3", "8", "2"))
     End Sub
 End Class
+
+''' <summary>立体直接生成 › 横穴付き円柱 (SolDDat11d) and 横穴付き円筒 (SolDDat11).</summary>
+Public Class SideHoleTests
+    Private Const Ok = "データＯＫ|データのエラーチェックが終了しました！"
+
+    <Fact>
+    Public Sub CylinderWithSideHole()
+        Dim msgs = DirectSolidTests.Generate(Of SolDDat11d)(Function(m) m.MenuSpec0, "100", "20", "6", "4", "8", "2")
+        Assert.Equal(Ok, msgs.Last())
+        ' Exact: the cylinder less the hole, a cylinder of radius 6 through the diameter (less its two end caps' curvature).
+        Dim exact = Math.PI * 400 * 100 - Math.PI * 36 * 40
+        Assert.InRange(DirectSolidTests.Volume(), exact * 0.99, exact * 1.01)
+        ' The hole's wall is round: every node near the hole's axis lies at radius 6 from it.
+        Dim nearHole = Enumerable.Range(1, Npoint).Where(Function(i) Math.Sqrt((Xdata(i) - 50) ^ 2 + Ydata(i) ^ 2) < 6.5).ToList()
+        Assert.NotEmpty(nearHole)
+        Assert.All(nearHole, Sub(i) Assert.InRange(Math.Sqrt((Xdata(i) - 50) ^ 2 + Ydata(i) ^ 2), 5.999, 6.001))
+    End Sub
+
+    <Fact>
+    Public Sub TubeWithSideHole()
+        Dim msgs = DirectSolidTests.Generate(Of SolDDat11)(Function(m) m.MenuSpec1, "100", "20", "16", "5", "4", "8", "2", "2")
+        Assert.Equal(Ok, msgs.Last())
+        Dim exact = Math.PI * (400 - 256) * 100 - Math.PI * 25 * 4
+        Assert.InRange(DirectSolidTests.Volume(), exact * 0.99, exact * 1.01)
+        Dim nearHole = Enumerable.Range(1, Npoint).Where(Function(i) Zdata(i) > 0 And Math.Sqrt((Xdata(i) - 50) ^ 2 + Ydata(i) ^ 2) < 5.5).ToList()
+        Assert.NotEmpty(nearHole)
+        Assert.All(nearHole, Sub(i) Assert.InRange(Math.Sqrt((Xdata(i) - 50) ^ 2 + Ydata(i) ^ 2), 4.999, 5.001))
+    End Sub
+
+    <Fact>
+    Public Sub SideHoleGeneratorsRefuseAHoleTooLarge()
+        Assert.Equal({"データエラー|寸法が間違っています！"}, DirectSolidTests.Generate(Of SolDDat11d)(Function(m) m.MenuSpec0, "100", "20", "12", "4", "8", "2"))
+        Assert.Equal({"データエラー|寸法が間違っています！"}, DirectSolidTests.Generate(Of SolDDat11)(Function(m) m.MenuSpec1, "100", "20", "16", "9", "4", "8", "2", "2"))
+        Assert.Equal({"データエラー|分割数が間違っています！"}, DirectSolidTests.Generate(Of SolDDat11)(Function(m) m.MenuSpec1, "100", "20", "16", "5", "4", "8", "2", "0"))
+    End Sub
+End Class
