@@ -6,8 +6,9 @@ Public Class SolDDat1
     Private Sub SolDDat1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         DataGridView1.ColumnCount = 4
         DataGridView2.ColumnCount = 22
-        For Each c In {"番号", "Ｘ", "Ｙ", "Ｚ"}.Select(Function(t, i) New With {t, i})
-            DataGridView1.Columns(c.i).HeaderText = c.t
+        Dim heads() As String = {"番号", "Ｘ", "Ｙ", "Ｚ"}
+        For j = 0 To 3
+            DataGridView1.Columns(j).HeaderText = heads(j)
         Next
         DataGridView2.Columns(0).HeaderText = "番号"
         DataGridView2.Columns(1).HeaderText = "材料"

@@ -20,7 +20,7 @@ Public Class SolDDat11
         Dim len As Double = v(0), ro As Double = v(1), ri As Double = v(2), a As Double = v(3)
         Dim m1 As Integer = v(4), m2 As Integer = v(5), m3 As Integer = v(6), m4 As Integer = v(7)
         Dim b As Double = 2 * a, xc As Double = len / 2
-        If len <= 0 Or a <= 0 Or ri >= ro Or b >= ri Or b > len / 4 Then
+        If len <= 0 Or a <= 0 Or ri >= ro Or b >= ri Or b >= len / 2 Then
             MsgBox("寸法が間違っています！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If

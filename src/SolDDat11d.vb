@@ -99,7 +99,7 @@ Public Class SolDDat11d
         Dim len As Double = v(0), r As Double = v(1), a As Double = v(2)
         Dim m1 As Integer = v(3), n As Integer = Math.Max(1, Math.Ceiling(v(4) / 4)), m3 As Integer = v(5)
         Dim c As Double = Math.Max(0.5 * r, 1.5 * a), b As Double = 2 * a, xc As Double = len / 2
-        If len <= 0 Or a <= 0 Or c >= r / Math.Sqrt(2) Or b > len / 4 Then
+        If len <= 0 Or a <= 0 Or c >= r / Math.Sqrt(2) Or b >= len / 2 Then
             MsgBox("寸法が間違っています！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
