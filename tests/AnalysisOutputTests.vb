@@ -5,7 +5,7 @@ Public Class AnalysisOutputTests
     Public Sub DeckHoldsNodesAndOneElementSetPerMaterial()
         LoadModel("hex2.au3")
         Dim file = Path.Combine(NewFolder(), "hex2.inp")
-        Dim msgs = ModelOperationTests.RunForm(Of SolDDat10)(Function(m) m.AnalFile, Sub(f) f.TextBox1.Text = file)
+        Dim msgs = RunForm(Of SolDDat10)(Function(m) m.AnalFile, Sub(f) f.TextBox1.Text = file)
         Assert.Equal({"ファイル保存完了|データをファイルへ保存しました。"}, msgs)
         Dim lines = IO.File.ReadAllLines(file)
         Assert.Equal({"*HEADING", "TEST two hex 4x2x2", "*NODE", "1, 0, 0, 2"}, lines.Take(4))
@@ -18,7 +18,7 @@ Public Class AnalysisOutputTests
     <Fact>
     Public Sub DeckNeedsAModel()
         Nelem = 0
-        Assert.Equal({"データエラー|構造データが入力されていません！"}, ModelOperationTests.RunForm(Of SolDDat10)(Function(m) m.AnalFile, Sub(f) f.TextBox1.Text = Path.Combine(NewFolder(), "x.inp")))
+        Assert.Equal({"データエラー|構造データが入力されていません！"}, RunForm(Of SolDDat10)(Function(m) m.AnalFile, Sub(f) f.TextBox1.Text = Path.Combine(NewFolder(), "x.inp")))
     End Sub
 
     <Fact>

@@ -3,19 +3,9 @@ Public Class DirectSolidTests
 
     ''' <summary>Fills the form's TextBox1.. in order, presses 設定 (declining the save), then runs the data check from the menu.</summary>
     Friend Shared Function Generate(Of T As Form)(item As Func(Of SolDMenu, MenuItem), ParamArray values() As String) As List(Of String)
-        Using menu = StartMenu()
-            item(menu).PerformClick()
-            UiDriver.Pump(100)
-            Using form = Application.OpenForms.OfType(Of T)().Single(), ui As New UiDriver(DialogResult.No)
-                For i = 0 To values.Length - 1
-                    CType(form.Controls("TextBox" & (i + 1)), TextBox).Text = values(i)
-                Next
-                CType(form.Controls("Button1"), Button).PerformClick()
-                UiDriver.Pump()
-                If ui.Messages.Count = 1 AndAlso ui.Messages(0).StartsWith("計算終了確認|") Then menu.MainData11.PerformClick()
-                Return ui.Messages
-            End Using
-        End Using
+        Dim msgs = RunForm(Of T)(item, Sub(f) FillBoxes(f, values))
+        If msgs.Count = 1 AndAlso msgs(0).StartsWith("計算終了確認|") Then msgs.Add(CheckFromMenu())
+        Return msgs
     End Function
 
     ''' <summary>Volume of the model by 3 × 3 × 3 Gauss integration of each element's Jacobian.</summary>

@@ -2,13 +2,13 @@
 Public Class ElementEditTests
 
     Private Shared Function Delete(k1 As String, k2 As String) As List(Of String)
-        Return ModelOperationTests.RunForm(Of SolDDel1)(Function(m) m.MainData8, Sub(f)
+        Return RunForm(Of SolDDel1)(Function(m) m.MainData8, Sub(f)
                                                                                     f.TextBox1.Text = k1 : f.TextBox2.Text = k2
                                                                                 End Sub)
     End Function
 
     Private Shared Function Add(elem As Integer, face As Integer, Optional thickness As String = "1") As List(Of String)
-        Return ModelOperationTests.RunForm(Of SolDAdd)(Function(m) m.MainData9, Sub(f)
+        Return RunForm(Of SolDAdd)(Function(m) m.MainData9, Sub(f)
                                                                                    f.TextBox1.Text = elem.ToString() : f.TextBox2.Text = face.ToString()
                                                                                    f.TextBox3.Text = thickness : f.TextBox4.Text = "3"
                                                                                End Sub)

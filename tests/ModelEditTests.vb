@@ -1,18 +1,12 @@
 ''' <summary>全体データ › データ入力・修正 (SolDDat1), 構造モデルの移動 (SolDDat8), 構造の反転 (SolDDat5).</summary>
 Public Class ModelEditTests
 
-    Private Shared Function CheckFromMenu() As String
-        Using menu = StartMenu(), ui As New UiDriver()
-            menu.MainData11.PerformClick()
-            Return ui.LastMessage
-        End Using
-    End Function
     Private Const DataOk = "データＯＫ|データのエラーチェックが終了しました！"
 
     <Fact>
     Public Sub DataInputShowsTheModelAndStoresChanges()
         LoadModel("hex2.au3")
-        Dim msgs = ModelOperationTests.RunForm(Of SolDDat1)(Function(m) m.MainData1, Sub(f)
+        Dim msgs = RunForm(Of SolDDat1)(Function(m) m.MainData1, Sub(f)
                                                                                         Assert.Equal(32, f.DataGridView1.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
                                                                                         Assert.Equal(2, f.DataGridView2.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
                                                                                         f.DataGridView1.Rows(6).Cells(1).Value = "0.25"
@@ -59,7 +53,7 @@ Public Class ModelEditTests
     <Fact>
     Public Sub DataInputRefusesACellThatIsNotANumber()
         LoadModel("hex2.au3")
-        Dim msgs = ModelOperationTests.RunForm(Of SolDDat1)(Function(m) m.MainData1, Sub(f)
+        Dim msgs = RunForm(Of SolDDat1)(Function(m) m.MainData1, Sub(f)
                                                                                         f.DataGridView1.Rows(0).Cells(1).Value = "abc"
                                                                                         f.DataGridView1.Rows.RemoveAt(31)
                                                                                     End Sub)
@@ -70,7 +64,7 @@ Public Class ModelEditTests
     <Fact>
     Public Sub MoveTurnsThenShifts()
         LoadModel("hex2.au3")
-        ModelOperationTests.RunForm(Of SolDDat8)(Function(m) m.MainData6, Sub(f)
+        RunForm(Of SolDDat8)(Function(m) m.MainData6, Sub(f)
                                                                               f.TextBox1.Text = "10" : f.TextBox6.Text = "90"
                                                                           End Sub)
         ' Node 22 at (4, 0, 2) turns to (0, 4, 2) and moves to (10, 4, 2).
@@ -93,13 +87,13 @@ Public Class ModelEditTests
     <Fact>
     Public Sub MirrorNegatesCoordinatesAndKeepsElementsPositive()
         LoadModel("hex2.au3")
-        ModelOperationTests.RunForm(Of SolDDat5)(Function(m) m.MenuReverse2, Sub(f)
+        RunForm(Of SolDDat5)(Function(m) m.MenuReverse2, Sub(f)
                                                                                  f.RadioButton1.Checked = True : f.TextBox1.Text = "0"
                                                                              End Sub)
         Assert.Equal({-4.0!, 0!}, {Xdata.Skip(1).Min(), Xdata.Skip(1).Max()})
         Assert.Equal(DataOk, CheckFromMenu())
         LoadModel("hex2.au3")
-        ModelOperationTests.RunForm(Of SolDDat5)(Function(m) m.MenuReverse2, Sub(f)
+        RunForm(Of SolDDat5)(Function(m) m.MenuReverse2, Sub(f)
                                                                                  f.RadioButton3.Checked = True : f.TextBox1.Text = "1"
                                                                              End Sub)
         Assert.Equal({0!, 2.0!}, {Zdata.Skip(1).Min(), Zdata.Skip(1).Max()})

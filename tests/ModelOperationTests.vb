@@ -1,20 +1,6 @@
 ''' <summary>全体データ: 構造の合成 (SolDDat9), ２分割 (SolDDat7), 面の傾斜化 (SolDDat3), 円穴の底・入口のＲ (SolDDat4).</summary>
 Public Class ModelOperationTests
 
-    ''' <summary>Opens the form from its menu item, lets fill set its controls, presses 設定 and declines the save.</summary>
-    Friend Shared Function RunForm(Of T As Form)(item As Func(Of SolDMenu, MenuItem), fill As Action(Of T)) As List(Of String)
-        Using menu = StartMenu()
-            item(menu).PerformClick()
-            UiDriver.Pump(100)
-            Using form = Application.OpenForms.OfType(Of T)().Single(), ui As New UiDriver(DialogResult.No)
-                fill(form)
-                CType(form.Controls.Find("Button1", True).Single(), Button).PerformClick()
-                UiDriver.Pump()
-                Return ui.Messages
-            End Using
-        End Using
-    End Function
-
     Private Shared Function Merge(added As String, joint As Boolean) As List(Of String)
         Return RunForm(Of SolDDat9)(Function(m) m.MainData7, Sub(f)
                                                                   f.TextBox1.Text = Path.Combine(DataDir, "hex2.au3")

@@ -2,18 +2,7 @@
 Public Class PlaneGeneratorTests
 
     Private Shared Function Generate(Of T As Form)(item As Func(Of SolDMenu, MenuItem), values As String(), ParamArray answers() As Object) As List(Of String)
-        Using menu = StartMenu()
-            item(menu).PerformClick()
-            UiDriver.Pump(100)
-            Using form = Application.OpenForms.OfType(Of T)().Single(), ui As New UiDriver(answers)
-                For i = 0 To values.Length - 1
-                    CType(form.Controls("TextBox" & (i + 1)), TextBox).Text = values(i)
-                Next
-                CType(form.Controls("Button1"), Button).PerformClick()
-                UiDriver.Pump()
-                Return ui.Messages
-            End Using
-        End Using
+        Return RunForm(Of T)(item, Sub(f) FillBoxes(f, values), answers)
     End Function
 
     ''' <summary>Every node used, no two at one place, and every element turning the same way round as the first.</summary>

@@ -26,10 +26,7 @@ Public Class StartAndCheckTests
     Private Shared Function CheckMessage(Optional change As Action = Nothing) As String
         LoadModel("hex2.au3")
         If change IsNot Nothing Then change()
-        Using menu = StartMenu(), ui As New UiDriver()
-            menu.MainData11.PerformClick()
-            Return ui.LastMessage
-        End Using
+        Return CheckFromMenu()
     End Function
 
     <Fact>

@@ -108,6 +108,38 @@ Friend Module TestData
         Return dir
     End Function
 
+    ''' <summary>
+    ''' Opens a form from its menu item, lets fill set its controls and presses its 設定 (Button1). Boxes are
+    ''' answered in order from answers, or declined with No when none are given.
+    ''' </summary>
+    Public Function RunForm(Of T As Form)(item As Func(Of SolDMenu, MenuItem), fill As Action(Of T), ParamArray answers() As Object) As List(Of String)
+        Using menu = StartMenu()
+            item(menu).PerformClick()
+            UiDriver.Pump(100)
+            Using form = Application.OpenForms.OfType(Of T)().Single(), ui As New UiDriver(If(answers.Length = 0, {DialogResult.No}, answers))
+                fill(form)
+                CType(form.Controls.Find("Button1", True).Single(), Button).PerformClick()
+                UiDriver.Pump()
+                Return ui.Messages
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Sets the form's TextBox1, TextBox2, … to values in order.</summary>
+    Public Sub FillBoxes(form As Form, values() As String)
+        For i = 0 To values.Length - 1
+            CType(form.Controls.Find("TextBox" & (i + 1), True).Single(), TextBox).Text = values(i)
+        Next
+    End Sub
+
+    ''' <summary>The message of 全体データ › データチェック on the model in memory.</summary>
+    Public Function CheckFromMenu() As String
+        Using menu = StartMenu(), ui As New UiDriver()
+            menu.MainData11.PerformClick()
+            Return ui.LastMessage
+        End Using
+    End Function
+
     Public Sub LoadModel(name As String)
         DfileInputU(Path.Combine(DataDir, name))
     End Sub
