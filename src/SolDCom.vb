@@ -1488,13 +1488,13 @@ Module SolDCom
         Next
     End Sub
     ''' <summary>
-    ''' Cuts at the first dot anywhere in the path, so "mesh.v2.dat" gives "mesh"; without a dot the
-    ''' whole string is returned.
+    ''' Cuts at the last dot of the file name itself, so "a.b\mesh.v2.dat" gives "a.b\mesh.v2"; a
+    ''' name without an extension is returned whole.
     ''' </summary>
     Public Sub FileName(ByRef fxx As String, ByRef fxb As String)
         Dim k As Integer
-        k = InStr(fxx, ".")
-        If k > 0 Then
+        k = InStrRev(fxx, ".")
+        If k > InStrRev(fxx, "\") And k > InStrRev(fxx, "/") Then
             fxb = Left(fxx, k - 1)
         Else
             fxb = fxx

@@ -27,6 +27,15 @@ Public Class WholeModelFileTests
     End Sub
 
     <Fact>
+    Public Sub FileNameCutsOnlyAtTheDotOfTheFileName()
+        Dim root = ""
+        FileName("/home/a.b/v1.2\m.au3", root)
+        Assert.Equal("/home/a.b/v1.2\m", root)
+        FileName("/home/a.b/m", root)
+        Assert.Equal("/home/a.b/m", root)
+    End Sub
+
+    <Fact>
     Public Sub ReadOverUnsavedModelAsksFirstAndNoKeepsTheModel()
         Dim file = CopyOf("hex2.au3")
         Using menu = StartMenu()
