@@ -158,6 +158,7 @@ Public Class MeshAuc5M
         If JE < 0 Then
             MsgBox("左端断面データファイルを読み込めません！", , "ファイルエラー")
             Me.Close()
+            Exit Sub
         End If
 
         ' Sized from the 2D mesh counts, before Load resets Nelem and Npoint to the 3D totals.
@@ -262,6 +263,7 @@ Public Class MeshAuc5M
         Me.Show()
         Label2.Text = "計算中！ しばらくお待ちください。"
         LeftPlaneData()
+        If Me.IsDisposed Then Exit Sub
         ' NodeCount must run before Npoint is sized, because it sets Npv. Each section adds one
         ' full layer plus one corner-only middle layer, e.g. Npointb=21, Npv=8, Nsect=3 gives
         ' 21*4+8*3=108 nodes.

@@ -722,6 +722,7 @@ Public Class MeshAuz5M
             MsgBox("左端断面データファイルを読み込めません！", ,
                                  "ファイルエラー")
             Me.Close()
+            Exit Sub
         End Try
 
         '   Auz  5M   2/3/2012
@@ -1440,6 +1441,7 @@ Public Class MeshAuz5M
             MsgBox("右端断面データファイルを読み込めません！", ,
                                 "ファイルエラー")
             Me.Close()
+            Exit Sub
         End Try
 
         '  要素数・節点数のチェック         v7.5
@@ -1800,6 +1802,7 @@ ByRef thetaX() As Single, ByRef thetaY() As Single)
         ' 入力データを読み込み(属性：Title, kind_elem, kind_material)
         '--------------------------------------------------------------------
         Call LeftPlaneData()
+        If Me.IsDisposed Then Exit Sub
 
         ' 自動メッシュ生成のための要素・節点数の再計算
         '--------------------------------------------------------------------
@@ -1813,6 +1816,7 @@ ByRef thetaX() As Single, ByRef thetaY() As Single)
             If SolDCom.KindSect = 2 Then
                 '    右端面の設定と要素のマッチング(v5.1)
                 Call RightPlaneData()
+                If Me.IsDisposed Then Exit Sub
 
 
             End If
@@ -1837,9 +1841,9 @@ ByRef thetaX() As Single, ByRef thetaY() As Single)
         '--------------------------------------------------------------------
         If SolDCom.KindBody > 0 And Ncenter > 0 Then
             Npbase = SolDCom.Npoint
-            ' The added axis points exist on every other face. For example, Npadd=5 and Nsect=4
-            ' add 10.
-            SolDCom.Npoint = SolDCom.Npoint + Npadd * (SolDCom.Nsect / 2.0)
+            ' The added axis points exist on every odd face (1, 3, ...). For example, Npadd=5 adds
+            ' 10 for Nsect=4 and for Nsect=3.
+            SolDCom.Npoint = SolDCom.Npoint + Npadd * ((SolDCom.Nsect + 1) \ 2)
         End If
 
         ' 節点座標・要素配列の再定義

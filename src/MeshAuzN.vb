@@ -81,6 +81,7 @@ Public Class MeshAuzN
         If kh < 0 Then
             MsgBox(fxx & "ファイルを読み込めません！", , "ファイルエラー")
             Me.Close()
+            Exit Sub
         End If
 
         ReDim Jpoint(Npoint), NumNodeV(Npoint)
@@ -184,7 +185,7 @@ Public Class MeshAuzN
             ' Npointb, which the right file is checked against and which kind 1 does not
             ' reallocate.
             LeftPlaneData(Faun)
-            RightPlaneData(Fadd, 1)
+            If Not IsDisposed Then RightPlaneData(Fadd, 1)
         Else
             ' With a negative distance the read section becomes the right end and the left end is
             ' generated. Either way, interpolation runs from left (wr = 0) to right.
@@ -192,12 +193,13 @@ Public Class MeshAuzN
                 ' Kind 0 allocates the arrays and sets the base counts here, because LeftPlaneGene
                 ' reads the section from the X, Y, Z and NNelem of this file.
                 RightPlaneData(Faun, 0)
-                LeftPlaneGene()
+                If Not IsDisposed Then LeftPlaneGene()
             Else
                 LeftPlaneData(Faun)
-                RightPlaneGene()
+                If Not IsDisposed Then RightPlaneGene()
             End If
         End If
+        If IsDisposed Then Exit Sub
 
         Nelem = Nelemb * Nsect
         Dim kh As Integer
@@ -308,6 +310,7 @@ Public Class MeshAuzN
         If kh < 0 Then
             MsgBox(fxx & "ファイルを読み込めません！", , "ファイルエラー")
             Me.Close()
+            Exit Sub
         End If
 
         If kind > 0 Then
@@ -501,6 +504,7 @@ Public Class MeshAuzN
         sw.Close()
 
         MeshGene()
+        If IsDisposed Then Exit Sub
         DfilePrepA()
         If Not ff = "" Then Title = ff
 

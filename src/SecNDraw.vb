@@ -448,6 +448,11 @@ Public Class SecNDraw
             Xdata(ixp) = xs(xd(ixp))
             Ydata(ixp) = ys(xd(ixp))
             Zdata(ixp) = zs(xd(ixp))
+            ' The view's turned coordinates take the new numbering too, so the next draw keeps
+            ' the view. xd(ixp) >= ixp, so each is read before it is overwritten.
+            Xmodel(ixp) = Xmodel(xd(ixp))
+            Ymodel(ixp) = Ymodel(xd(ixp))
+            Zmodel(ixp) = Zmodel(xd(ixp))
         Next ixp
         '
         kf1 = KE1
@@ -1342,8 +1347,8 @@ Public Class SecNDraw
                     Else
                         Nstore = Nstore + 1
                         KmouseDrag = 1
-                        ' InitFlag 0 with KmouseDrag 1 recomputes the box and the view without
-                        ' recentring the model.
+                        ' InitFlag 0 with KmouseDrag 1 recomputes the box and the view from the
+                        ' renumbered Xmodel, without recentring or turning the model back.
                         InitFlag = 0
                         KparamChange = 1
                         PicImage = New Bitmap(PictureBox1.Width, PictureBox1.Height)

@@ -36,6 +36,14 @@ Public Class MeshGenerationTests
     End Sub
 
     <Fact>
+    Public Sub MissingSectionFileEndsGenerationOverAModelInMemory()
+        AssertGenerated(Generate(Function(m) m.PartData1, "part1.auz"), 2, 32)
+        Dim messages = Generate(Function(m) m.PartData1, "part1.auz", Sub() Faum = Path.Combine(DataDir, "none.aum"))
+        Assert.Equal("ファイルエラー|左端断面データファイルを読み込めません！", Assert.Single(messages))
+        Assert.Equal(0, Nelem)
+    End Sub
+
+    <Fact>
     Public Sub PartMeshBranchesOfEndSectionsConnectionAndTwist()
         ' Similar end sections at half size, with a twist.
         AssertGenerated(Generate(Function(m) m.PartData1, "part1.auz", Sub()
@@ -73,6 +81,14 @@ Public Class MeshGenerationTests
         ' The points added on side 1-2-3 lie on its arc through (0,0), (1,-0.3), (2,0): centre (1, 1.5167).
         Dim onArc = Enumerable.Range(1, Npoint).Count(Function(i) Math.Abs(Math.Sqrt((Math.Sqrt(Xdata(i) ^ 2 + Ydata(i) ^ 2) - 1) ^ 2 + (Zdata(i) - 1.51667) ^ 2) - 1.81667) < 0.001)
         Assert.True(onArc >= 5, "points on the arc: " & onArc)
+    End Sub
+
+    <Fact>
+    Public Sub RevolutionAboutTheAxisWithAnOddSectionCountPassesTheCheck()
+        AssertGenerated(Generate(Function(m) m.PartData1, "rot1.auz", Sub()
+                                                                           Faum = Path.Combine(DataDir, "sectcurve.aum") : XBL = 0 : Nsect = 3
+                                                                       End Sub), 3, 39)
+        Assert.Equal("データＯＫ|データのエラーチェックが終了しました！", CheckFromMenu())
     End Sub
 
     <Fact>

@@ -57,6 +57,9 @@ Public Class PlaneMeshTests
                     XYCalc(sx, sy)
                     xs.Add(sx) : ys.Add(sy)
                 Next
+                ' Element 1 is kept and must be drawn where it was, under its new node numbers.
+                Dim kept = Function() Enumerable.Range(1, 8).Select(Function(i) Xscreen(NNelem(1, i)) & "," & Yscreen(NNelem(1, i))).ToList()
+                Dim before = kept()
                 Dim pic = view.PictureBox1
                 Dim mouse = Sub(name As String, px As Single, py As Single) GetType(Control).GetMethod(name, Instance).Invoke(pic, {New MouseEventArgs(MouseButtons.Left, 1, CInt(px), CInt(py), 0)})
                 GetType(Control).GetMethod("OnKeyDown", Instance).Invoke(view, {New KeyEventArgs(Keys.Menu Or Keys.Alt)})
@@ -67,6 +70,7 @@ Public Class PlaneMeshTests
                     UiDriver.Pump()
                     Assert.Equal("ファイル保存完了|データをファイルへ保存しました。", ui.LastMessage)
                 End Using
+                Assert.Equal(before, kept())
             End Using
             Assert.Equal({8, 1, 1}, {Npoint, Nelem, NumMat(1)})
             ReadPlane(menu, saved)
@@ -79,7 +83,7 @@ Public Class PlaneMeshTests
     Public Sub DeletingElementsCompactsNodesAndElements()
         SnFileInputU(Path.Combine(DataDir, "plate2.aun"))
         Using view As New SecNDraw
-            ReDim Xdata(Npoint), Ydata(Npoint), Zdata(Npoint)
+            ReDim Xdata(Npoint), Ydata(Npoint), Zdata(Npoint), Xmodel(Npoint), Ymodel(Npoint), Zmodel(Npoint)
             For i = 1 To Npoint
                 Xdata(i) = X(i) : Ydata(i) = Y(i) : Zdata(i) = Z(i)
             Next

@@ -19,6 +19,12 @@ Friend Class UiDriver
             Answers.Enqueue(a)
         Next
         Ticker.Start()
+        AddHandler Application.ThreadException, AddressOf Thrown
+    End Sub
+
+    ''' <summary>An exception caught by the message loop (under Mono it ends the program) is kept as "exception|text".</summary>
+    Private Sub Thrown(sender As Object, e As Threading.ThreadExceptionEventArgs)
+        Messages.Add("exception|" & e.Exception.ToString())
     End Sub
 
     Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
@@ -76,6 +82,7 @@ Friend Class UiDriver
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Ticker.Stop()
+        RemoveHandler Application.ThreadException, AddressOf Thrown
         Ticker.Dispose()
         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not TypeOf x Is SolDMenu).ToList()
             f.Close()
