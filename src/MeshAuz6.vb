@@ -27,7 +27,8 @@ Public Class MeshAuz6
 
     Private Sub MeshAuz6_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
-        If Fauz = "" Then
+        ' The last names are taken only for reading; a save keeps the spec in memory as it is.
+        If Fauz = "" And InOut = 0 Then
             TmpFileIn()
         End If
         KfileOK = 0

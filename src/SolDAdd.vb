@@ -59,9 +59,15 @@ Public Class SolDAdd
         SolDDat5.SaveAsk()
         Me.Close()
     End Sub
+    ''' <summary>The node at face point i moved by (dx, dy, dz): an existing node there (within a thousandth of the move) or a new one.</summary>
     Private Function NewPoint(ByVal p(,) As Single, ByVal i As Integer, ByVal dx As Single, ByVal dy As Single, ByVal dz As Single) As Integer
+        Dim x As Single = p(i, 1) + dx, y As Single = p(i, 2) + dy, z As Single = p(i, 3) + dz
+        Dim tol As Single = 0.001 * Math.Sqrt(dx * dx + dy * dy + dz * dz)
+        For k = 1 To Npoint
+            If Math.Abs(Xdata(k) - x) <= tol And Math.Abs(Ydata(k) - y) <= tol And Math.Abs(Zdata(k) - z) <= tol Then Return k
+        Next
         Npoint = Npoint + 1
-        Xdata(Npoint) = p(i, 1) + dx : Ydata(Npoint) = p(i, 2) + dy : Zdata(Npoint) = p(i, 3) + dz
+        Xdata(Npoint) = x : Ydata(Npoint) = y : Zdata(Npoint) = z
         Return Npoint
     End Function
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click

@@ -18,14 +18,16 @@ Public Class SolDDat1
         DataGridView1.Columns(0).ReadOnly = True
         DataGridView2.Columns(0).ReadOnly = True
         TextBox1.Text = Title
+        ' The values are shown as text ("R" keeps every digit), so an edited cell keeps what is typed
+        ' and GridValues decides what is not a number.
         For i = 1 To Npoint
-            DataGridView1.Rows.Add(i, Xdata(i), Ydata(i), Zdata(i))
+            DataGridView1.Rows.Add(i, Xdata(i).ToString("R"), Ydata(i).ToString("R"), Zdata(i).ToString("R"))
         Next
         For ne = 1 To Nelem
             Dim row(21) As Object
-            row(0) = ne : row(1) = NumMat(ne)
+            row(0) = ne : row(1) = CStr(NumMat(ne))
             For j = 1 To 20
-                row(j + 1) = NNelem(ne, j)
+                row(j + 1) = CStr(NNelem(ne, j))
             Next
             DataGridView2.Rows.Add(row)
         Next

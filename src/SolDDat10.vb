@@ -31,15 +31,23 @@ Public Class SolDDat10
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
-        Elem3DPrep()                    ' Nmat：最大の材料番号
-        Using w As New System.IO.StreamWriter(TextBox1.Text)
+        ' 最大の材料番号（Elem3DPrep は作画中の表示を消すので使わない）
+        Dim matMax = Enumerable.Range(1, Nelem).Max(Function(ne) NumMat(ne))
+        Dim w As System.IO.StreamWriter
+        Try
+            w = New System.IO.StreamWriter(TextBox1.Text)
+        Catch ex As Exception
+            MsgBox("出力ファイル名が間違っています！", MsgBoxStyle.OkOnly, "データエラー")
+            Exit Sub
+        End Try
+        Using w
             w.WriteLine("*HEADING")
             w.WriteLine(Title)
             w.WriteLine("*NODE")
             For i = 1 To Npoint
                 w.WriteLine(LTrim(Str(i)) & ", " & LTrim(Str(Xdata(i))) & ", " & LTrim(Str(Ydata(i))) & ", " & LTrim(Str(Zdata(i))))
             Next
-            For m = 1 To Nmat
+            For m = 1 To matMax
                 Dim mat = m
                 Dim elems = Enumerable.Range(1, Nelem).Where(Function(ne) NumMat(ne) = mat).ToList()
                 If elems.Count = 0 Then Continue For

@@ -16,6 +16,29 @@ Public Class AnalysisOutputTests
     End Sub
 
     <Fact>
+    Public Sub OutputRefusesAnEmptyNameAndLeavesTheOpenViewAsItWas()
+        LoadModel("hex2.au3")
+        Using menu = StartMenu()
+            menu.MainData5.PerformClick()
+            menu.AnalFile.PerformClick()
+            UiDriver.Pump(100)
+            Dim view = Application.OpenForms.OfType(Of E3DDrawC)().Single()
+            Dim deck = Application.OpenForms.OfType(Of SolDDat10)().Single()
+            Using ui As New UiDriver()
+                deck.TextBox1.Text = ""
+                deck.Button1.PerformClick()
+                Assert.Equal({"データエラー|出力ファイル名が間違っています！"}, ui.Messages)
+                Assert.False(deck.IsDisposed)
+                deck.TextBox1.Text = Path.Combine(NewFolder(), "hex2.inp")
+                deck.Button1.PerformClick()
+                view.Button4.PerformClick()
+                UiDriver.Pump()
+                Assert.Equal("ファイル保存完了|データをファイルへ保存しました。", Assert.Single(ui.Messages.Skip(1)))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DeckNeedsAModel()
         Nelem = 0
         Assert.Equal({"データエラー|構造データが入力されていません！"}, RunForm(Of SolDDat10)(Function(m) m.AnalFile, Sub(f) f.TextBox1.Text = Path.Combine(NewFolder(), "x.inp")))

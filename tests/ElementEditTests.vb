@@ -53,6 +53,16 @@ Public Class ElementEditTests
     End Sub
 
     <Fact>
+    Public Sub ElementsAddedSideBySideShareTheirNodes()
+        LoadModel("hex2.au3")
+        Add(1, 1)
+        Add(2, 1)
+        ' The second shares two corners, two corner midsides and one far midside with the first.
+        Assert.Equal({4, 51}, {Nelem, Npoint})
+        Assert.StartsWith("データＯＫ|", CheckFromMenu())
+    End Sub
+
+    <Fact>
     Public Sub AddingOnASharedFaceIsRefused()
         LoadModel("hex2.au3")
         Assert.Equal({"データエラー|他の要素と共有している面です！"}, Add(1, 5))

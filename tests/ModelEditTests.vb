@@ -54,7 +54,11 @@ Public Class ModelEditTests
     Public Sub DataInputRefusesACellThatIsNotANumber()
         LoadModel("hex2.au3")
         Dim msgs = RunForm(Of SolDDat1)(Function(m) m.MainData1, Sub(f)
-                                                                                        f.DataGridView1.Rows(0).Cells(1).Value = "abc"
+                                                                                        ' Typed into the cell's editor, as a person types it over the value.
+                                                                                        f.DataGridView1.CurrentCell = f.DataGridView1.Rows(0).Cells(1)
+                                                                                        f.DataGridView1.BeginEdit(True)
+                                                                                        f.DataGridView1.EditingControl.Text = "abc"
+                                                                                        f.DataGridView1.EndEdit()
                                                                                         f.DataGridView1.Rows.RemoveAt(31)
                                                                                     End Sub)
         Assert.Equal({"データエラー|数値でないデータがあります！"}, msgs)

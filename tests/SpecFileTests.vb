@@ -59,6 +59,24 @@ Public Class SpecFileTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SpecTypedInAFreshStartIsSavedWithItsOwnSection()
+        Using menu = StartMenu()
+            IO.File.WriteAllLines(Path.Combine(DirOpen, "SolidData.tmp"), {"A.aum", "", "", "", "", "", ""})
+            For Each save In {menu.PartData0c, menu.CrosData0c}
+                Dim file = Path.Combine(NewFolder(), If(save Is menu.PartData0c, "b.auz", "b.auc"))
+                If save Is menu.PartData0c Then AuzFileInputU(Path.Combine(DataDir, "part1.auz")) Else AucFileInputU(Path.Combine(DataDir, "cros1.auc"))
+                Fauz = "" : Fauc = "" : Faum = "B.aum"
+                Using ui As New UiDriver(file)
+                    save.PerformClick()
+                    UiDriver.Pump()
+                End Using
+                Assert.Equal("B.aum", Faum)
+                Assert.Contains(",B.aum", IO.File.ReadAllText(file))
+            Next
+        End Using
+    End Sub
+
     Private Shared Function PartSpecState() As String
         Dim parts As New List(Of Object) From {Title, KindBody, KindSect, KindConnect, Nsect, AngleMesh, Faum, XBL, YBL}
         If KindSect = 1 And KindBody = 0 Then parts.Add(RatioSim)
