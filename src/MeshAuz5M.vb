@@ -1215,6 +1215,14 @@ Public Class MeshAuz5M
 
         If SolDCom.KindBody = 1 And Ncenter > 0 Then
 
+            ' The axis elements pair an odd section with the next even one, so a full ring needs
+            ' an even number of sections: face 0 carries no added points for an odd last section.
+            If SolDCom.AngleMesh2 = SolDCom.AngleMesh + 360 And SolDCom.Nsect Mod 2 <> 0 Then
+                kh = -1
+                MsgBox("周の分割数が偶数になっていません！", , "データエラー")
+                Exit Sub
+            End If
+
             '       中心軸上に辺がある要素の検出と辺節点数のカウント
             '       （辺は反時計回り云々）
             ReDim NLadd(Nelemb, 7)

@@ -89,6 +89,11 @@ Public Class MeshGenerationTests
                                                                            Faum = Path.Combine(DataDir, "sectcurve.aum") : XBL = 0 : Nsect = 3
                                                                        End Sub), 3, 39)
         Assert.Equal("データＯＫ|データのエラーチェックが終了しました！", CheckFromMenu())
+        ' A full ring pairs its sections about the axis, so an odd count is refused.
+        Dim messages = Generate(Function(m) m.PartData1, "rot1.auz", Sub()
+                                                                          Faum = Path.Combine(DataDir, "sectcurve.aum") : XBL = 0 : Nsect = 3 : AngleMesh2 = 360
+                                                                      End Sub)
+        Assert.Equal("データエラー|周の分割数が偶数になっていません！", Assert.Single(messages))
     End Sub
 
     <Fact>
