@@ -469,14 +469,14 @@ Public Class SecNDraw
                     NNelem(nra, kn) = nno(nn)
                 Next kn
                 NumMat(nra) = NumMat(nel)
-                If KE1 <= nel And nel <= KE2 Then
-                    ' Only survivors that lay inside the old KE1..KE2 range are marked drawn. KE1
-                    ' itself is left unchanged.
-                    KdrawElem(nra) = 1
-                End If
+                ' Each survivor keeps its own drawn flag, and KE2 follows the last survivor of the
+                ' old KE1..KE2 range. KE1 itself is left unchanged.
+                KdrawElem(nra) = KdrawElem(nel)
+                If nel <= KE2 Then kf2 = nra
             End If
         Next nel
         Nelem = nra
+        KE2 = kf2
         If KE2 > Nelem Then KE2 = Nelem
     End Sub
     Private Sub ElemDeleteExe(ByVal nb As Integer, ByVal kelemdel() As Integer)
@@ -626,7 +626,9 @@ Public Class SecNDraw
     End Sub
     Private Sub InitDrawExe()
         ' This draws into PicImage at full size and resets zoom and pan. InitFlag becomes 2 only
-        ' after drawing, because DrawExecute still reads the caller's value.
+        ' after drawing, because DrawExecute still reads the caller's value. The bitmap that
+        ' PicImage replaced is released here.
+        If PictureBox1.Image IsNot Nothing AndAlso PictureBox1.Image IsNot PicImage Then PictureBox1.Image.Dispose()
         PictureBox1.Image = PicImage
         Dim gr As Graphics = Graphics.FromImage(PictureBox1.Image)
         gr.Clear(Color.White)
@@ -912,6 +914,8 @@ Public Class SecNDraw
             XYCalc(xrb, yrb)
             gr.DrawString(LTrim(NumMat(k)), stfontb, strBrush2, xrb, yrb)
         End If
+        strfont.Dispose() : stfontb.Dispose() : stfontm.Dispose()
+        strBrush.Dispose() : strBrush2.Dispose() : drawpen.Dispose()
     End Sub
     Private Sub ReDrawExe()
         Dim gr As Graphics
@@ -1025,6 +1029,8 @@ Public Class SecNDraw
                         Ymb = e.Y
                         Xmouse(1) = Xmb
                         Ymouse(1) = Ymb
+                        Xmouse(2) = Xmb
+                        Ymouse(2) = Ymb
                         KmouseDrag = 1
                     End If
                 End If
@@ -1032,6 +1038,9 @@ Public Class SecNDraw
                 If e.X > 0 And e.Y > 0 And e.X < PictureBox1.Width And e.Y < PictureBox1.Height Then
                     Xm0 = e.X
                     Ym0 = e.Y
+                    ' A click with no preview then commits no pan on release.
+                    Xm1 = e.X
+                    Ym1 = e.Y
                 End If
             Case Windows.Forms.MouseButtons.Right
                 ' Right-click picking works only when KrearTreat > 0.
@@ -1102,6 +1111,10 @@ Public Class SecNDraw
                             DrawFocusRect2()
                             KmouseDrag = 1
                         End If
+                        ' The corner that is not the last position is the press point; it goes
+                        ' back to Xmouse(1) before the new position is sorted in.
+                        If Xmouse(1) = Xmb Then Xmouse(1) = Xmouse(2)
+                        If Ymouse(1) = Ymb Then Ymouse(1) = Ymouse(2)
                         Xmb = e.X
                         Ymb = e.Y
                         Xmouse(2) = Xmb
@@ -1532,6 +1545,7 @@ Public Class SecNDraw
         ' KindRot is 0 here, so the current history slot is overwritten.
         InitFlag = 2
         KparamChange = 1
+        PicImage.Dispose()
         PicImage = New Bitmap(PictureBox1.Width, PictureBox1.Height)
         PictureBox1.Image = PicImage
         gr = Graphics.FromImage(PictureBox1.Image)

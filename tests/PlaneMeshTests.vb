@@ -33,6 +33,23 @@ Public Class PlaneMeshTests
         End Using
     End Sub
 
+    ''' <summary>The box round elements e1..e2 in the picture's pixels, 3 pixels wider each way: left, top, right, bottom.</summary>
+    Private Shared Function ScreenBox(e1 As Integer, e2 As Integer) As Single()
+        Dim xs As New List(Of Single), ys As New List(Of Single)
+        For e = e1 To e2
+            For i = 1 To 8
+                Dim sx = Xscreen(NNelem(e, i)), sy = Yscreen(NNelem(e, i))
+                XYCalc(sx, sy)
+                xs.Add(sx) : ys.Add(sy)
+            Next
+        Next
+        Return {xs.Min() - 3, ys.Min() - 3, xs.Max() + 3, ys.Max() + 3}
+    End Function
+
+    Private Shared Sub Mouse(view As SecNDraw, name As String, button As MouseButtons, px As Single, py As Single)
+        GetType(Control).GetMethod(name, Instance).Invoke(view.PictureBox1, {New MouseEventArgs(button, 1, CInt(px), CInt(py), 0)})
+    End Sub
+
     <Fact>
     Public Sub PlaneViewDrawsAndAltDragDeletesThenSaves()
         Dim file = CopyOf("plate2.aun")
@@ -51,22 +68,15 @@ Public Class PlaneMeshTests
                 Next
                 Assert.True(blue > 100)
                 ' A rectangle round element 2 on screen, dragged with Alt held.
-                Dim xs As New List(Of Single), ys As New List(Of Single)
-                For i = 1 To 8
-                    Dim sx = Xscreen(NNelem(2, i)), sy = Yscreen(NNelem(2, i))
-                    XYCalc(sx, sy)
-                    xs.Add(sx) : ys.Add(sy)
-                Next
+                Dim b = ScreenBox(2, 2)
                 ' Element 1 is kept and must be drawn where it was, under its new node numbers.
                 Dim kept = Function() Enumerable.Range(1, 8).Select(Function(i) Xscreen(NNelem(1, i)) & "," & Yscreen(NNelem(1, i))).ToList()
                 Dim before = kept()
-                Dim pic = view.PictureBox1
-                Dim mouse = Sub(name As String, px As Single, py As Single) GetType(Control).GetMethod(name, Instance).Invoke(pic, {New MouseEventArgs(MouseButtons.Left, 1, CInt(px), CInt(py), 0)})
                 GetType(Control).GetMethod("OnKeyDown", Instance).Invoke(view, {New KeyEventArgs(Keys.Menu Or Keys.Alt)})
                 Using ui As New UiDriver(DialogResult.Yes, DialogResult.Yes, saved)
-                    mouse("OnMouseDown", xs.Min() - 3, ys.Min() - 3)
-                    mouse("OnMouseMove", xs.Max() + 3, ys.Max() + 3)
-                    mouse("OnMouseUp", xs.Max() + 3, ys.Max() + 3)
+                    Mouse(view, "OnMouseDown", MouseButtons.Left, b(0), b(1))
+                    Mouse(view, "OnMouseMove", MouseButtons.Left, b(2), b(3))
+                    Mouse(view, "OnMouseUp", MouseButtons.Left, b(2), b(3))
                     UiDriver.Pump()
                     Assert.Equal("ファイル保存完了|データをファイルへ保存しました。", ui.LastMessage)
                 End Using
@@ -76,6 +86,40 @@ Public Class PlaneMeshTests
             ReadPlane(menu, saved)
             Assert.Equal({8, 1}, {Npoint, Nelem})
             Assert.Equal(10.0!, X.Skip(1).Max())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PlaneViewZoomsByALeftwardDragDeletesInTheZoomAndPans()
+        Using menu = StartMenu()
+            ReadPlane(menu, CopyOf("plate3.aun"))
+            menu.MenuPL3D4.PerformClick()
+            UiDriver.Pump(100)
+            Using view = Application.OpenForms.OfType(Of SecNDraw)().Single(), ui As New UiDriver(DialogResult.Yes, DialogResult.Yes, DialogResult.No)
+                ' Zoom to elements 1 and 2, dragged from lower right to upper left by way of element 2.
+                Dim b = ScreenBox(1, 2)
+                Mouse(view, "OnMouseDown", MouseButtons.Left, b(2), b(3))
+                Mouse(view, "OnMouseMove", MouseButtons.Left, (b(0) + 3 * b(2)) / 4, (b(1) + b(3)) / 2)
+                Mouse(view, "OnMouseMove", MouseButtons.Left, b(0), b(1))
+                Mouse(view, "OnMouseUp", MouseButtons.Left, b(0), b(1))
+                UiDriver.Pump()
+                Assert.Equal({1, 2}, {KE1, KE2})
+                ' Deleting element 1 in the zoom leaves the old element 2 alone drawn.
+                b = ScreenBox(1, 1)
+                GetType(Control).GetMethod("OnKeyDown", Instance).Invoke(view, {New KeyEventArgs(Keys.Menu Or Keys.Alt)})
+                Mouse(view, "OnMouseDown", MouseButtons.Left, b(0), b(1))
+                Mouse(view, "OnMouseMove", MouseButtons.Left, b(2), b(3))
+                Mouse(view, "OnMouseUp", MouseButtons.Left, b(2), b(3))
+                UiDriver.Pump()
+                Assert.Equal({2, 1, 1, 0}, {Nelem, KE2, KdrawElem(1), KdrawElem(2)})
+                ' A middle drag pans by its length; a middle click after it does not pan.
+                Mouse(view, "OnMouseDown", MouseButtons.Middle, 100, 100)
+                Mouse(view, "OnMouseMove", MouseButtons.Middle, 160, 100)
+                Mouse(view, "OnMouseUp", MouseButtons.Middle, 160, 100)
+                Mouse(view, "OnMouseDown", MouseButtons.Middle, 200, 200)
+                Mouse(view, "OnMouseUp", MouseButtons.Middle, 200, 200)
+                Assert.Equal(60.0!, CSng(GetType(SecNDraw).GetField("Xmove", Instance).GetValue(view)))
+            End Using
         End Using
     End Sub
 
