@@ -98,8 +98,8 @@ Public Class SolDDat9
                     SurfaceSet2(ke, kbuf)
                     StdPointCalc(ke, jp, kp, kbuf)
                     If jp > 0 Then
-                        ksw = 1
                         BaseElemMove(ke, jp, kp, kbuf)
+                        If KEset2(ke) > 0 Then ksw = 1
                     End If
                 End If
             Next
@@ -224,7 +224,7 @@ Public Class SolDDat9
                 End If
             Else
                 xb2 = thepi
-                If Z2(k) < 0 Then xb2 = xb2 + thepi
+                If Z2(k) < 0 Then xb2 = xb2 + 2 * thepi
             End If
             THETHA(k) = xb2
         Next
@@ -339,6 +339,7 @@ Public Class SolDDat9
         gr.DrawString(SolDCom.Title, fnt4, bsh4, 4, 4)
         SurfaceDrawC1(gr, SolDCom.KE1, SolDCom.KE2, 1, n1)
         System.Windows.Forms.Application.DoEvents()
+        fnt4.Dispose() : bsh4.Dispose()
     End Sub
 
     ''' <summary>
@@ -544,7 +545,6 @@ Public Class SolDDat9
     Private Sub Picture1Draw()
         Dim n1 As Integer
 
-        Dim gr1 As System.Drawing.Graphics = PictureBox1.CreateGraphics
         If System.IO.File.Exists(SolDCom.Fm) Then
             Try
                 SolDCom.DfileInputU(SolDCom.Fm)
@@ -560,6 +560,7 @@ Public Class SolDDat9
                 End If
             End If
             System.Windows.Forms.Application.DoEvents()
+            Dim gr1 As System.Drawing.Graphics = PictureBox1.CreateGraphics
             gr1.Clear(Color.White)
             DrawExecute(n1, gr1)
             gr1.Dispose()
@@ -571,7 +572,6 @@ Public Class SolDDat9
     Private Sub Picture2Draw()
         Dim n1 As Integer
 
-        Dim gr2 As System.Drawing.Graphics = PictureBox2.CreateGraphics
         If System.IO.File.Exists(SolDCom.Fadd) Then
             Try
                 SolDCom.DfileInputU(SolDCom.Fadd)
@@ -587,6 +587,7 @@ Public Class SolDDat9
                 End If
             End If
             System.Windows.Forms.Application.DoEvents()
+            Dim gr2 As System.Drawing.Graphics = PictureBox2.CreateGraphics
             gr2.Clear(Color.White)
             DrawExecute(n1, gr2)
             gr2.Dispose()

@@ -39,6 +39,17 @@ Public Class ModelOperationTests
     End Sub
 
     <Fact>
+    Public Sub CurvedBaseMidsideFollowsTheArcThroughTheNegativeZAxis()
+        ' Corners at 180° and 270° round the x axis on a base of radius 10: the midside goes to 225°.
+        Vbase = 10
+        Xdata = {0, 0, 0, 0} : Ydata = {0, -10, 0, 0} : Zdata = {0, 0, -10, 0}
+        Using form As New SolDDat9
+            GetType(SolDDat9).GetMethod("CurveMiddle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {1, 2, 3})
+        End Using
+        Assert.Equal({-7.07, -7.07}, {Math.Round(Ydata(3), 2), Math.Round(Zdata(3), 2)})
+    End Sub
+
+    <Fact>
     Public Sub DivideKeepsTheChosenSide()
         LoadModel("hex2.au3")
         RunForm(Of SolDDat7)(Function(m) m.MenuDivide2, Sub(f)
