@@ -67,6 +67,7 @@ Public Class MeshAuc6
         If KfileOK > 0 Then
             If InOut = 0 Then
                 SpecFileIn()
+                If KfileOK = 0 Then Exit Sub
             Else
                 AucFileOutU(Fauc)                         '出力ファイル書込み
                 KdataChange4 = 0

@@ -65,6 +65,7 @@ Public Class MeshAun6
         If KfileOK > 0 Then
             If InOut = 0 Then
                 PlaneFileIn()
+                If KfileOK = 0 Then Exit Sub
             Else
                 SnFileOutU(Faun)                         '出力ファイル書込み
             End If

@@ -67,6 +67,7 @@ Public Class MeshAuz6
         If KfileOK > 0 Then
             If InOut = 0 Then
                 SpecFileIn()
+                If KfileOK = 0 Then Exit Sub
             Else
                 AuzFileOutU(Fauz)                         '出力ファイル書込み
                 KdataChange3 = 0

@@ -2093,6 +2093,7 @@ Module SolDCom
 
         gr.FillPolygon(Grs, g)
         If kind > 0 Then gr.DrawPolygon(Pens.Black, g)
+        Grs.Dispose()
     End Sub
     ''' <summary>
     ''' Perspective projection onto a screen rlenscreen in front of the eye: Xscreen =

@@ -421,6 +421,7 @@ Public Class SolDDat3
     Private Sub RadioButton4_Click(sender As Object, e As EventArgs) Handles RadioButton4.Click
         If KindSlope = 2 Then
             KindSlope = 1
+            Call ValStore()
             Call CondDisp()
         End If
     End Sub
@@ -428,6 +429,7 @@ Public Class SolDDat3
     Private Sub RadioButton5_Click(sender As Object, e As EventArgs) Handles RadioButton5.Click
         If KindSlope = 1 Then
             KindSlope = 2
+            Call ValStore()
             Call CondDisp()
         End If
     End Sub

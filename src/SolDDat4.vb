@@ -232,6 +232,7 @@ Public Class SolDDat4
 
                                         kr = KsurfPoint(l + 1)      ' 節点番号をKrにセット
                                         Call MidPointC(kh, j, kk, kr)       ' 節点j,kkの円弧の中点の座標を求め、点krに設定する
+                                        If kh < 0 Then GoTo LExit
                                         ' Only the first edge lying on ring m1 gets its midside
                                         ' node put on the circle.
                                         Exit For

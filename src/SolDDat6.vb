@@ -91,6 +91,7 @@ Public Class SolDDat6
         If KfileOK > 0 Then
             If InOut = 0 Then
                 DfileIn()
+                If KfileOK = 0 Then Exit Sub
             Else
                 DfileOutU(SolDCom.Fm)                         '出力ファイル書込み
                 KdataChange5 = 0

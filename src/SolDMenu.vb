@@ -332,10 +332,8 @@ Public Class SolDMenu
                             If Ng < 0 Then
                                 Nerr = Nerr + 1
                                 s1 = "Error" & LTrim(Str(Nerr))
-                                ' The point number shown is k1, the index along w (1 to 3), not
-                                ' the running count nInteg.
                                 s1 = s1 & "  要素" & Str(num) & "の積分点"
-                                s1 = s1 & Str(k1) & "で"
+                                s1 = s1 & Str(nInteg) & "で"
                                 ErrBuf(Nerr) = s1 & " 面積が負か0" & s2
                                 If Nerr = 10 Then
                                     ErrorDisp(1, Nerr, ErrBuf)
