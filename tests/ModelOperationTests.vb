@@ -39,14 +39,14 @@ Public Class ModelOperationTests
     End Sub
 
     <Fact>
-    Public Sub CurvedBaseMidsideFollowsTheArcThroughTheNegativeZAxis()
-        ' Corners at 180° and 270° round the x axis on a base of radius 10: the midside goes to 225°.
-        Vbase = 10
-        Xdata = {0, 0, 0, 0} : Ydata = {0, -10, 0, 0} : Zdata = {0, 0, -10, 0}
-        Using form As New SolDDat9
-            GetType(SolDDat9).GetMethod("CurveMiddle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {1, 2, 3})
-        End Using
-        Assert.Equal({-7.07, -7.07}, {Math.Round(Ydata(3), 2), Math.Round(Zdata(3), 2)})
+    Public Sub CrossingOnATubeSnapsTheBaseAndKeepsItsArcBelowTheAxis()
+        ' The crossing column's far face runs from the bottom of the tube to the point y = 0, z = -10.
+        Dim messages = RunForm(Of SolDDat9)(Function(m) m.MainData7, Sub(f)
+                                                                        f.TextBox1.Text = Path.Combine(DataDir, "tube4.au3")
+                                                                        f.TextBox2.Text = Path.Combine(DataDir, "crostube4.au3")
+                                                                    End Sub)
+        Assert.Equal({"計算終了確認|合成構造をデータファイルへ出力しますか？"}, messages)
+        Assert.Equal(18, Nelem)
     End Sub
 
     <Fact>
