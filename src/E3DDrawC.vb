@@ -239,7 +239,7 @@ Public Class E3DDrawC
                     itm = If(xp1 < PictureBox1.Width, 3, 4)
                 End If
                 RotateCalc(itm, rth)
-                EyeAngle = Math.Atan(Eyeh / Rlenmodel) * 180 / 3.141593F
+                EyeAngle = Math.Atan(Eyeh / Rlenmodel) * 180 / Pai
                 TmatrixCalE(90 - EyeAngle, 0.0, 0.0, TransMat)
                 TmatrixCalD(0.0, 0.0, rth, qys)
                 TmatMulti(TransMat, qys)

@@ -130,12 +130,6 @@ Public Class MeshAuz5M
         Dim x1b, x2b, y1b, y2b, x3b, y3b As Single
         Dim i, ix As Integer
         Dim th(3) As Single
-        Dim pi, pi2 As Single
-
-        ' pi holds a quarter turn and is used for points straight above or below the centre. pi2
-        ' is a full turn, used to unwrap angles.
-        pi = 1.570796
-        pi2 = 6.283185
 
         '原点を移動してからの計算
 
@@ -177,9 +171,9 @@ Public Class MeshAuz5M
             y2b = y1b - yc
             If x2b = 0.0 Then
                 If y2b > 0.0 Then
-                    th(i) = pi
+                    th(i) = Hpai
                 Else
-                    th(i) = -pi
+                    th(i) = -Hpai
                 End If
             ElseIf y2b = 0.0 Then
                 If x2b > 0.0 Then
@@ -213,11 +207,11 @@ Public Class MeshAuz5M
                 '前方向にして良い
                 If th2 < th1 Then ' th2-th1>= 180
                     ix = 1
-                    th2 = th2 + pi2
+                    th2 = th2 + Dpai
                 End If
                 If th3 < th2 Then ' th3-th2>=180
                     ix = 1
-                    th3 = th3 + pi2
+                    th3 = th3 + Dpai
                 End If
                 If ix = 0 Then Exit Do
             Loop
@@ -226,8 +220,8 @@ Public Class MeshAuz5M
             Do
                 ix = 0
                 '後方向向にして良い
-                If th2 < th3 Then ix = 1 : th2 = th2 + pi2
-                If th1 < th2 Then ix = 1 : th1 = th1 + pi2
+                If th2 < th3 Then ix = 1 : th2 = th2 + Dpai
+                If th1 < th2 Then ix = 1 : th1 = th1 + Dpai
                 If ix = 0 Then Exit Do
             Loop
         End If
@@ -667,7 +661,7 @@ Public Class MeshAuz5M
 
 
             ' Degrees to radians, for example 90 to 1.570796.
-            dth = 3.141593F * SolDCom.AngleMesh / 180
+            dth = Pai * SolDCom.AngleMesh / 180
             cg = Math.Cos(dth)
             sg = Math.Sin(dth)
 
@@ -888,7 +882,7 @@ Public Class MeshAuz5M
         '                                       7/18/2010
         '-----------------------------------------------------------
 
-        dr = -3.141593F * SolDCom.AngleMesh / 180
+        dr = -Pai * SolDCom.AngleMesh / 180
 
         ' Section origins 1..Ns2-1 are interpolated only for KindConnect=0. For example, Ns2=4
         ' gives ra=0.25 at Ml=1. Otherwise Xsect must already be filled.
@@ -1070,8 +1064,8 @@ Public Class MeshAuz5M
         Dim nb, ku1, From As Integer
         Dim ratio, dr, dth, cg, sg, Xnow, Ynow, drx, Nsb As Single
 
-        dr = 3.141593F * SolDCom.AngleMesh / 180
-        drx = 3.141593F * (SolDCom.AngleMesh2 - SolDCom.AngleMesh) / 180
+        dr = Pai * SolDCom.AngleMesh / 180
+        drx = Pai * (SolDCom.AngleMesh2 - SolDCom.AngleMesh) / 180
 
         Npb = Npointb + Npadd
 

@@ -1234,7 +1234,7 @@ Public Class SecNDraw
                             If itm > 0 Then
                                 ' EyeAngle is the eye elevation in degrees. With Eyeh from HFactor
                                 ' 2 and DistFactor 3 it is atan(2/3), about 33.7.
-                                EyeAngle = Math.Atan(Eyeh / Rlenmodel) * 180 / 3.141593F
+                                EyeAngle = Math.Atan(Eyeh / Rlenmodel) * 180 / Pai
                                 'Z軸回りの視点の回転
                                 TmatrixCalE(90 - EyeAngle, 0.0, 0.0, TransMat)
                                 'Z軸回りの回転

@@ -52,14 +52,13 @@ Module SolDCom
 
     '-------------------------------------------------------------------------------
     Public Sub AngleCalc(ByVal xdist As Single, ByVal ydist As Single, ByRef rad As Single)
-        Dim i As Integer, pai2 As Single
+        Dim i As Integer
 
-        pai2 = Hpai
         If xdist = 0.0 Then
             If ydist > 0.0 Then
-                rad = pai2
+                rad = Hpai
             Else
-                rad = -pai2
+                rad = -Hpai
             End If
         ElseIf ydist = 0.0 Then
             If xdist > 0.0 Then

@@ -245,7 +245,7 @@ Public Class SolDDat11f
     Dim nk1, Ns, N_v, nb As Integer
     Dim x_, y_ As Single
     Dim co, si, th, dn, t As Single
-    th = 3.141593F * Alpha / 180.0F
+    th = Pai * Alpha / 180.0F
     nb = Npointb
     If KindRad = 0 Then
       ' A full ring ends on the angle-0 face already stored, so that last face is not computed
@@ -338,7 +338,6 @@ Public Class SolDDat11f
   Private Sub PlaneLine()
     Dim Np, N1, i As Integer
     Dim r, r0, r1, r2, t As Single
-    Dim pi2 As Single = 6.283185
     Dim sn, cs As Single
     Np = 2 * Mesh(2)
     r0 = Rlen(2)
@@ -346,7 +345,7 @@ Public Class SolDDat11f
     For i = 1 To Np
       ' (i-1)/Np stops one step short of angle 0, so no boundary point is duplicated.
       t = (i - 1) / Np
-      r = pi2 * t
+      r = Dpai * t
       cs = Math.Cos(r)
       sn = Math.Sin(r)
       N1 = N1 + 1

@@ -314,7 +314,7 @@ LExit:
             ' If the two angles straddle the 0/2π seam, the smaller is lifted by 2π so the mean
             ' falls between them. For example, 0.1 and 6.2 become 6.383 and 6.2, mean 6.29, not
             ' 3.15.
-            If Math.Abs(th2 - th1) > 3.141593F Then                     ' 角度の補正
+            If Math.Abs(th2 - th1) > Pai Then                     ' 角度の補正
                 If th1 < th2 Then
                     th1 = th1 + 6.283186F
                 Else
@@ -464,7 +464,7 @@ LExit:
         End Select
         Call AngleCalc(b1, al1, c1)
         Call AngleCalc(b2, al2, c2)
-        If Math.Abs(c2 - c1) > 3.141593F Then                     ' 角度の補正
+        If Math.Abs(c2 - c1) > Pai Then                     ' 角度の補正
             If c1 < c2 Then
                 c1 = c1 + 6.283186F
             Else

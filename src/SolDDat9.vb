@@ -199,11 +199,10 @@ Public Class SolDDat9
     ''' two end nodes; the angle in the y-z plane is the average of their angles.
     ''' </summary>
     Private Sub CurveMiddle(ByVal k1 As Integer, ByVal k2 As Integer, ByVal km As Integer)
-        Dim X2() As Single, Y2() As Single, Z2() As Single, THETHA() As Single
+        Dim X2() As Single, Y2() As Single, Z2() As Single, Theta() As Single
         Dim k As Integer, kb As Integer
-        Dim xb2 As Single, thepi As Single
-        ReDim X2(2), Y2(2), Z2(2), THETHA(2)
-        thepi = 1.570796!
+        Dim xb2 As Single
+        ReDim X2(2), Y2(2), Z2(2), Theta(2)
         For k = 1 To 2
             If k = 1 Then
                 kb = k1
@@ -218,18 +217,18 @@ Public Class SolDDat9
             If Y2(k) <> 0 Then
                 xb2 = Math.Atan(Z2(k) / Y2(k))
                 If Y2(k) < 0 Then
-                    xb2 = xb2 + 3.141593!
+                    xb2 = xb2 + Pai
                 Else
-                    If xb2 < 0 Then xb2 = xb2 + 6.283185!
+                    If xb2 < 0 Then xb2 = xb2 + Dpai
                 End If
             Else
-                xb2 = thepi
-                If Z2(k) < 0 Then xb2 = xb2 + 2 * thepi
+                xb2 = Hpai
+                If Z2(k) < 0 Then xb2 = xb2 + 2 * Hpai
             End If
-            THETHA(k) = xb2
+            Theta(k) = xb2
         Next
         SolDCom.Xdata(km) = 0.5 * (X2(1) + X2(2))
-        xb2 = 0.5 * (THETHA(1) + THETHA(2))
+        xb2 = 0.5 * (Theta(1) + Theta(2))
         SolDCom.Ydata(km) = SolDCom.Vbase * Math.Cos(xb2)
         SolDCom.Zdata(km) = SolDCom.Vbase * Math.Sin(xb2)
     End Sub
