@@ -1474,7 +1474,7 @@ Public Class SecNDraw
         ' 600x450 is 6 by 4.5 inches.
         gr.DrawImage(PictureBox1.Image, 20, 80, 600, 450)
     End Sub
-    Private Sub SecN3Draw_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub SecNDraw_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
         ' Only one modifier is recorded, with Shift before Ctrl before Alt.
         If (e.Modifiers And Keys.Shift) = Keys.Shift Then
             KeyShift = 1
@@ -1492,13 +1492,13 @@ Public Class SecNDraw
             ReDrawExe()
         End If
     End Sub
-    Private Sub Bars3Draw_KeyUp(sender As Object, e As KeyEventArgs) Handles MyBase.KeyUp
+    Private Sub SecNDraw_KeyUp(sender As Object, e As KeyEventArgs) Handles MyBase.KeyUp
 
         ' Only Shift is cleared on release. Ctrl and Alt are cleared in MouseUp after their
         ' operation.
         KeyShift = 0
     End Sub
-    Private Sub Sec3Draw_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub SecNDraw_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ReDim Xmouse(2), Ymouse(2)
         If Kscreen = 0 Then
             Me.DesktopBounds = Screen.PrimaryScreen.WorkingArea

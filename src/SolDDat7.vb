@@ -210,7 +210,7 @@ Public Class SolDDat7
         Me.Close()
     End Sub
 
-    Private Sub SolDDat3_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub SolDDat7_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         KindAxis = 1
         RadioButton1.Checked = True
         RadioButton3.Checked = True
