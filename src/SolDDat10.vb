@@ -27,7 +27,7 @@ Public Class SolDDat10
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim line As String
-        If Nelem >= 1 = False Or Npoint >= 1 = False Then
+        If Nelem < 1 Or Npoint < 1 Then
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If

@@ -562,9 +562,7 @@ Public Class SolDMenu
     End Sub
     Private Sub PartData4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PartData4.Click
 
-        ' Comparisons bind left to right, so this reads (Nelem >= 1) = False. It is true when
-        ' there are no elements or no nodes.
-        If Nelem >= 1 = False Or Npoint >= 1 = False Then
+        If Nelem < 1 Or Npoint < 1 Then
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
@@ -629,7 +627,7 @@ Public Class SolDMenu
     End Sub
     Private Sub CrosData4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CrosData4.Click
 
-        If Nelem >= 1 = False Or Npoint >= 1 = False Then
+        If Nelem < 1 Or Npoint < 1 Then
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
@@ -674,7 +672,7 @@ Public Class SolDMenu
 
         ' The midside calculation indexes NNelem and the coordinate arrays, so it needs elements
         ' and nodes to exist.
-        If Nelem >= 1 = False Or Npoint >= 1 = False Then
+        If Nelem < 1 Or Npoint < 1 Then
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
@@ -690,7 +688,7 @@ Public Class SolDMenu
     End Sub
     Private Sub MainData5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainData5.Click
 
-        If Nelem >= 1 = False Or Npoint >= 1 = False Then
+        If Nelem < 1 Or Npoint < 1 Then
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
@@ -703,7 +701,7 @@ Public Class SolDMenu
     End Sub
     Private Sub MainData6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainData6.Click
 
-        If Nelem >= 1 = False Or Npoint >= 1 = False Then
+        If Nelem < 1 Or Npoint < 1 Then
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
@@ -719,7 +717,7 @@ Public Class SolDMenu
     End Sub
     Private Sub MainData8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainData8.Click
 
-        If Nelem >= 1 = False Or Npoint >= 1 = False Then
+        If Nelem < 1 Or Npoint < 1 Then
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
@@ -729,7 +727,7 @@ Public Class SolDMenu
     End Sub
     Private Sub MainData9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainData9.Click
 
-        If Nelem >= 1 = False Or Npoint >= 1 = False Then
+        If Nelem < 1 Or Npoint < 1 Then
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
@@ -748,7 +746,7 @@ Public Class SolDMenu
         Dim ans, ans2 As Integer
         Dim s1, s3, s4 As String
 
-        If Nelem >= 1 = False Or Npoint >= 1 = False Then
+        If Nelem < 1 Or Npoint < 1 Then
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
@@ -981,7 +979,7 @@ Public Class SolDMenu
     End Sub
     Private Sub MenuDivide2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuDivide2.Click
 
-        If Nelem >= 1 = False Or Npoint >= 1 = False Then
+        If Nelem < 1 Or Npoint < 1 Then
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
@@ -991,7 +989,7 @@ Public Class SolDMenu
     End Sub
     Private Sub MenuSlope_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSlope.Click
 
-        If Nelem >= 1 = False Or Npoint >= 1 = False Then
+        If Nelem < 1 Or Npoint < 1 Then
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
@@ -1001,7 +999,7 @@ Public Class SolDMenu
     End Sub
     Private Sub MenuCircBR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuCircBR.Click
 
-        If Nelem >= 1 = False Or Npoint >= 1 = False Then
+        If Nelem < 1 Or Npoint < 1 Then
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
@@ -1011,7 +1009,7 @@ Public Class SolDMenu
     End Sub
     Private Sub MenuReverse2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuReverse2.Click
 
-        If Nelem >= 1 = False Or Npoint >= 1 = False Then
+        If Nelem < 1 Or Npoint < 1 Then
             MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
