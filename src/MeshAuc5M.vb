@@ -15,7 +15,6 @@ Public Class MeshAuc5M
     Private CosXb(3), CosYb(3), XL(), YL() As Single
     Private Sub CrossPlaneCalF()
         Dim h, sinb, cosb As Single
-        Dim NR, j As Integer
         Dim i As Single
         Dim x1, y1, z1 As Single
         h = 3.141592653F * AngleMesh / 180
@@ -41,7 +40,6 @@ Public Class MeshAuc5M
     End Sub
     Private Sub CrossPlaneCalR()
         Dim h, hsq, sinb, cosb As Single
-        Dim NR, j As Integer
         Dim i As Single
         Dim x1, y1, z1 As Single
         h = 3.141592653F * AngleMesh / 180
@@ -76,7 +74,7 @@ Public Class MeshAuc5M
     Private Sub Debug2()
         Dim FileName As String
         Dim MO As String
-        Dim NR, NumFile, i, k, j As Integer
+        Dim NumFile, i, k, j As Integer
         NumFile = FreeFile()
         FileName = DirOpen + "\MeshAuz5debug2.dat"
         FileOpen(NumFile, FileName, OpenMode.Output)
@@ -104,8 +102,8 @@ Public Class MeshAuc5M
     End Sub
     Private Sub ElemGene()
         Dim LN1, NN As Integer
-        Dim LN2, NNB, k, L As Integer
-        Dim Ns2N, NsN, ns, NsP, i, j, j2, j3 As Integer
+        Dim LN2, NNB, L As Integer
+        Dim Ns2N, NsN, ns, NsP, i, j As Integer
         Dim NelemP(8), NP(8) As Integer
         Ns2N = (Npointb + Npv)
         NN = 0
@@ -147,8 +145,7 @@ Public Class MeshAuc5M
     End Sub
     Private Sub LeftPlaneData()
         Dim JE As Integer
-        Dim i, j, m As Integer
-        Dim MO As String
+        Dim i, j As Integer
         JE = 0
         Try
             SfileInputU(Faum)
@@ -177,7 +174,7 @@ Public Class MeshAuc5M
         Nelemb = Nelem : Npointb = Npoint
     End Sub
     Private Sub MeshPlaneCalc()
-        Dim Ns, Nss, i, j, Nsm1, k As Integer
+        Dim Ns, i, j As Integer
         Dim NsP, NPL, NPR, j2 As Integer
         Dim X1, X2 As Single
         Dim XM(3) As Single

@@ -30,7 +30,7 @@ Public Class MeshAuz5M
                              ByVal i3 As Integer)
 
         Dim area, bmin, dx1, dx2, dx3 As Single
-        Dim x1, x2, x3, y1, y2, y3, x4, y4 As Single
+        Dim x1, x2, x3, y1, y2, y3 As Single
 
         Dim xc, yc As Single
         Dim rc, th1, th2, th3 As Single
@@ -126,8 +126,8 @@ Public Class MeshAuz5M
         ' ii:制御パラメータ              th(i):作業変数
         ' area:３角形面積（始点:1,2>0）
 
-        Dim area, a, cc, ch, cm, cn As Single
-        Dim x1b, x2b, y1b, y2b, x3b, y3b As Single
+        Dim area, cc, ch, cm, cn As Single
+        Dim x1b, x2b, y1b, y2b As Single
         Dim i, ix As Integer
         Dim th(3) As Single
 
@@ -341,14 +341,13 @@ Public Class MeshAuz5M
 
         '                7/28/2010
 
-        Dim i, j, jj, m, p, pb, n As Integer
+        Dim i, j, m, p, pb, n As Integer
         Dim ii, j2 As Integer
 
 
         Dim NL(8), NLy(8) As Integer
-        Dim m1, m2, i1, i2, i1b, i2b, i3 As Integer
+        Dim m1, i1b As Integer
         Dim pt, Ib As Integer
-        Dim ku As Integer
         Dim isign As Integer
 
         ' 左右面とも半円筒
@@ -704,8 +703,7 @@ Public Class MeshAuz5M
         '　　　　　　　　　　　　　　　     8/18/2009
         '-------------------------------------------------
 
-        Dim i, j, n, k, m, kb, ku, ic As Integer
-        Dim area As Single
+        Dim i, j, n, k, kb As Integer
         Dim Jp() As Integer
         Dim Xb(), Yb() As Single
 
@@ -851,7 +849,7 @@ Public Class MeshAuz5M
 
         '                                7/18/2010
 
-        Dim Ib, Ml, Md, nMl, nMd, ku, ku2 As Integer
+        Dim Ib, Ml, Md, nMl, nMd, ku2 As Integer
         Dim nb, Mb, From As Integer
         Dim modect As Integer = 0
 
@@ -1060,9 +1058,9 @@ Public Class MeshAuz5M
 
         Dim Xg(3) As Single
 
-        Dim Ib, Ml, Md, ku2, modect, Npb, nMd As Integer
+        Dim Ib, Md, ku2, modect, Npb, nMd As Integer
         Dim nb, ku1, From As Integer
-        Dim ratio, dr, dth, cg, sg, Xnow, Ynow, drx, Nsb As Single
+        Dim dr, dth, cg, sg, Xnow, Ynow, drx, Nsb As Single
 
         dr = Pai * SolDCom.AngleMesh / 180
         drx = Pai * (SolDCom.AngleMesh2 - SolDCom.AngleMesh) / 180
@@ -1160,11 +1158,10 @@ Public Class MeshAuz5M
 
         '                          4/14/2011 #1
         '==================================================================
-        Dim ku, ku1, Md, Md1, MmdP, i, ii, j, NlP, NrP, ic, iP As Integer
-        Dim kp(), nc, np, jA, jAL, kA, kAR, kAL As Integer
+        Dim ku, ku1, i, ii, j, NlP, NrP, iP As Integer
+        Dim kp(), nc, jA, jAL, kA As Integer
         Dim nb, na, iA, kub As Integer
 
-        Dim Line As String
 
 
         ReDim kp(Npointb)
@@ -1426,12 +1423,12 @@ Public Class MeshAuz5M
         ' 　　Portcon　⇒Mesh Auzへの変更　　   5/24/2010
         '-------------------------------------------------
 
-        Dim erase0, i, j, k, kb, n, ne, nj As Integer
+        Dim i, j, kb As Integer
         ' RightPlaneData reads the right face and matches its elements to the left face. It starts
         ' from a reference node in a reference element on each face, then spreads through shared
         ' midside nodes. It leaves XR/YR indexed by left-face node number.
-        Dim kp, ke, ng As Integer
-        Dim kuL, kuR, jj0L, jj0R, m, mb, iL, iR, jL, jR, iLb, jLb As Integer
+        Dim kp, ng As Integer
+        Dim jj0L, jj0R, iL, iR, jL, jR As Integer
         Dim NuL(), NuR(), MpointL() As Integer
 
         '   左端面の節点数（左端面要素から求める）
@@ -1782,7 +1779,6 @@ ByRef thetaX() As Single, ByRef thetaY() As Single)
     End Sub
     Private Sub MeshAuz5M_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim Line, filename As String
         Dim Title As String
 
         Dim kh As Integer = 0

@@ -33,7 +33,7 @@ Public Class MeshAuzN
         End If
     End Sub
     Private Sub ElemGene()
-        Dim i As Integer, k As Integer, j As Integer, iv As Integer, jv As Integer, nest As Integer
+        Dim i As Integer, k As Integer, iv As Integer, jv As Integer, nest As Integer
         Dim nodev(8) As Integer, nnvv(8) As Integer
         Dim ib As Integer, ib0 As Integer, ib1 As Integer, ib2 As Integer
         k = 0
@@ -115,7 +115,7 @@ Public Class MeshAuzN
     Private Sub LeftPlaneGene()
 
         Dim i As Integer, k As Integer, iv As Integer
-        Dim iel As Integer, inode As Integer
+        Dim inode As Integer
         Dim xp As Single, yp As Single, zp As Single
         Dim a As Single, b As Single, c As Single, s As Single
         Dim rc(3) As Single, ss(3) As Single, tt(3) As Single, uu(3) As Single
@@ -176,7 +176,7 @@ Public Class MeshAuzN
 
     End Sub
     Private Sub MeshGene()
-        Dim ff As String, fbase As String
+        Dim ff As String
         ff = Title
         Label2.Text = "計算中！ しばらくお待ちください。"
 
@@ -268,7 +268,7 @@ Public Class MeshAuzN
         Next i
     End Sub
     Private Sub NodeCount(ByRef kh As Integer)
-        Dim i As Integer, iv As Integer, n As Integer, in1 As Integer, ntotal As Integer
+        Dim i As Integer, iv As Integer, n As Integer, in1 As Integer
         Dim NLpoint() As Integer
         ReDim NLpoint(Npointb)
         kh = 0 : Npv = 0
@@ -349,7 +349,7 @@ Public Class MeshAuzN
     Private Sub RightPlaneGene()
 
         Dim i As Integer, k As Integer, iv As Integer
-        Dim iel As Integer, inode As Integer
+        Dim inode As Integer
         Dim xp As Single, yp As Single, zp As Single
         Dim a As Single, b As Single, c As Single, s As Single
         Dim rc(3) As Single, ss(3) As Single, tt(3) As Single, uu(3) As Single

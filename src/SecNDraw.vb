@@ -549,7 +549,7 @@ Public Class SecNDraw
     End Sub
     Private Sub ElemSearch3(ByVal k1 As Integer, ByVal k2 As Integer, ByRef nb As Integer, ByRef kelemdel() As Integer)
         ' 要素サーチ  2013.04.05 2016.11.03
-        Dim iflag, nel, kn, Nnode, Lelem As Integer
+        Dim nel, kn, Nnode, Lelem As Integer
         Dim rx1, rx2, ry1, ry2 As Single
         Lelem = 8
         nb = 0
@@ -746,12 +746,10 @@ Public Class SecNDraw
 10:     Next k
     End Sub
     Private Sub PictDraw(ByRef gr As Graphics)
-        Dim n, nc, nb, nn, nnb As Integer
-        Dim k, k1, k2, kp As Integer
-        Dim scalex, scaley, scalez, kstr As Integer
-        Dim xa, xb, xc, ya, yc As Single
+        Dim nc, nn, nnb As Integer
+        Dim k As Integer
+        Dim xa, xc, ya, yc As Single
         Dim s, t, xco, yco, xrb, yrb As Single
-        Dim srb, trb, s1, s2, t1 As Single
         Dim Kdisp(3) As Integer, shapeb(8), shapem(8) As Single
         Dim Xcen(2), Ycen(2) As Single
         Dim sout As String
@@ -935,7 +933,7 @@ Public Class SecNDraw
     End Sub
     Private Sub ShapeFuncS(ByVal s As Single, ByVal t As Single, ByRef shapeb() As Single)
         ' 2次8節点の形状関数  2013.03.06 2016.10.06
-        Dim s2, t2, z As Single
+        Dim s2, t2 As Single
         Dim st, s2t, st2 As Single
         s2 = s * s
         t2 = t * t
@@ -1168,13 +1166,13 @@ Public Class SecNDraw
         End If
     End Sub
     Private Sub PictureBox1_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseUp
-        Dim k1, kf1, kf2, kx, k, k2, kmx, kr As Integer
-        Dim ksave(), ielemdel(), nb, ixp, itm As Integer
+        Dim kf1, kf2, k, kmx, kr As Integer
+        Dim ksave(), ielemdel(), nb, itm As Integer
         Dim a, b As Integer
         Dim qys(4, 4) As Single
-        Dim xc, yc As Single, xc1, yc1, ylow, yupp, xlow, xupp As Single
-        Dim xmv, ymv, y0, xp1, yp1, xp2, yp2 As Single
-        Dim c, d, rth, q, qthdeg, qx, pdef, xm, ym, rphi, ryz As Single
+        Dim ylow, yupp, xlow, xupp As Single
+        Dim xp1, yp1, xp2, yp2 As Single
+        Dim rth As Single
         ReDim ksave(Nelem)
         Dim gr As Graphics = PictureBox1.CreateGraphics
         Select Case e.Button
@@ -1428,7 +1426,6 @@ Public Class SecNDraw
     End Sub
     Private Sub PictureBox1_MouseWheel(ByVal sender As Object,
                                    ByVal e As MouseEventArgs) Handles PictureBox1.MouseWheel
-        Dim x1, y1 As Single
         Dim x2, y2, x3, y3 As Integer
         If e.Delta = 0 Then Return
         Dim gr As Graphics
@@ -1456,7 +1453,6 @@ Public Class SecNDraw
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
         Dim gr As Graphics = e.Graphics
-        Dim k1, kp As Integer
         Dim sout As String
         'プリントページ作成　2013.03.04
         Dim Font1 As New Font("ＭＳ ゴシック", 12)

@@ -437,7 +437,7 @@ Public Class SolDDat11b
         Dim i2 As Integer
         Dim j3 As Integer
         Dim m As Integer
-        Dim DCos, DSin As Single
+        Dim DSin As Single
         Dim X1, Y1, XL1, YL1, DCosB, DSinB As Single
         Dim Xb(3), Yb(3) As Single
         Dim nbc As Integer

@@ -443,7 +443,7 @@ Public Class SolDDat11f
     TextBox6.Text = Str(Mesh(3))
   End Sub
   Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-    Dim j, fn, kh As Integer
+    Dim fn, kh As Integer
 
     Call DataSet(kh)
     fn = FreeFile()

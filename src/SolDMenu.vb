@@ -107,11 +107,11 @@ Public Class SolDMenu
     ''' </summary>
     Private Sub DataCheck()
         '   20節点２次元断面を仮定する
-        Dim i, j, k, k1, k2, k3, l, l1, n, num, Nerr As Integer
+        Dim i, j, k, k1, k2, l, n, num, Nerr As Integer
         Dim nDigi As Integer
         Dim nInteg, Ng As Integer
         Dim Area, u, v, w As Single
-        Dim d, dx, dy, dz As Single
+        Dim dx, dy, dz As Single
         Dim ErrBuf(10) As String
         Dim s1, s2 As String
 
@@ -137,7 +137,7 @@ Public Class SolDMenu
             ErrBuf(Nerr) = s1 & "  要素数が" & Str(Nelem) & s2
         End If
         '   要素データ（節点位置が異常でないこと）
-        Dim Loc(), lg As Integer
+        Dim Loc() As Integer
         For j = 1 To Nelem
             Num = NumMat(j)
             ' 材料番号
@@ -546,7 +546,7 @@ Public Class SolDMenu
 
     End Sub
     Private Sub PartData2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PartData2.Click
-        Dim Root, Fa As String
+        Dim Root As String
 
         Root = ""
         ' The save name is the part spec root from FileName with ".au3" appended, so "beam" gives
@@ -612,7 +612,7 @@ Public Class SolDMenu
 
     End Sub
     Private Sub CrosData2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CrosData2.Click
-        Dim Root, Fa As String
+        Dim Root As String
 
         Root = ""
         ' Fm becomes the crossing spec root plus ".au3", the same rule as for part data.
@@ -743,7 +743,7 @@ Public Class SolDMenu
         Dim DataXnew() As Single
         Dim DataYnew() As Single
         Dim DataZnew() As Single
-        Dim ans, ans2 As Integer
+        Dim ans As Integer
         Dim s1, s3, s4 As String
 
         If Nelem < 1 Or Npoint < 1 Then
