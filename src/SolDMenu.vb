@@ -1,7 +1,3 @@
-Imports System.Math
-Imports System.IO
-Imports System.Drawing
-
 ''' <summary>
 ''' Main menu form. Each item opens a separate window or runs a check on the shared model data
 ''' (Nelem, Npoint, NNelem, Xdata, Ydata, Zdata). InOut is set to 0 before read items and 1 before
