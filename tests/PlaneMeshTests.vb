@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Reflection
-
 ''' <summary>３次元平面の利用: MeshAun6, SecNDraw (with its Alt-drag delete) and MeshAuzN.</summary>
 Public Class PlaneMeshTests
     Private Const Instance = BindingFlags.NonPublic Or BindingFlags.Instance

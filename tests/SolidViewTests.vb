@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Reflection
-
 ''' <summary>構造の作画: E3DDrawC and the SolDCom routines it runs on.</summary>
 Public Class SolidViewTests
 
