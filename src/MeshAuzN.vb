@@ -176,8 +176,6 @@ Public Class MeshAuzN
 
     End Sub
     Private Sub MeshGene()
-        Dim ff As String
-        ff = Title
         Label2.Text = "計算中！ しばらくお待ちください。"
 
         If KindPlate = 0 Then

@@ -303,10 +303,6 @@ Public Class SolDDat9
 
         dpiX = gr.DpiX
         Dim dpiY As Single = gr.DpiY
-        Dim Xupper As Single = SolDCom.Xupper
-        Dim Xlower As Single = SolDCom.Xlower
-        Dim Yupper As Single = SolDCom.Yupper
-        Dim Ylower As Single = SolDCom.Ylower
         SolDCom.Elem3DPrep()
         SolDCom.DistFactor = 3
         SolDCom.HFactor = 2
