@@ -299,10 +299,6 @@ Public Class SolDDat9
         ReDim SolDCom.KSelem(SolDCom.Nelem, 6)
         Dim fnt4 As New System.Drawing.Font("ＭＳ ゴシック", 8)
         Dim bsh4 As System.Drawing.Brush = New System.Drawing.SolidBrush(System.Drawing.Color.Black)
-        Dim dpiX As Single
-
-        dpiX = gr.DpiX
-        Dim dpiY As Single = gr.DpiY
         SolDCom.Elem3DPrep()
         SolDCom.DistFactor = 3
         SolDCom.HFactor = 2
