@@ -39,9 +39,9 @@ Public Class SolDDat11
         SolDDat11d.BlockReset()
         For Each zone In {({0.0, xc - b, m1}), ({xc - b, xc + b, m4}), ({xc + b, len, m1})}
             Dim x0 = zone(0), x1 = zone(1)
-            SolDDat11d.BlockMesh(Function(p, q, s) around(x0 + p * (x1 - x0), q, radius(s)), CInt(zone(2)), m2, m3)
+            SolDDat11d.BlockMesh(Function(p, q, s) around(x0 + p * (x1 - x0), q, radius(s)), zone(2), m2, m3)
             If x0 <> xc - b Then
-                SolDDat11d.BlockMesh(Function(p, q, s) patch(x0 + p * (x1 - x0), b - 2 * b * q, radius(s)), CInt(zone(2)), m4, m3)
+                SolDDat11d.BlockMesh(Function(p, q, s) patch(x0 + p * (x1 - x0), b - 2 * b * q, radius(s)), zone(2), m4, m3)
             End If
         Next
         ' 穴の周りの O-grid：正方形の各辺と穴の 1/4 円の間
