@@ -91,7 +91,7 @@ End Class
 
 ''' <summary>Shared set-up: the main window as the program starts it, and the sample files.</summary>
 Friend Module TestData
-    Public ReadOnly DataDir As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
+    Public ReadOnly DataDir As String = Path.Combine(Path.GetDirectoryName(GetType(TestData).Assembly.Location), "data")
 
     ''' <summary>The main window, started as the program starts it; its .tmp files then go to a fresh folder.</summary>
     Public Function StartMenu() As SolDMenu
